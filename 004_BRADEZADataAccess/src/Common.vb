@@ -641,7 +641,7 @@ Public Class DBUtility
         connectionString = Util.GetString(WebContext.Application("LinqToSQL"))
         If connectionString = "" Then
             connectionString = ConfigurationManager.AppSettings("LinqToSQL")
-            connectionString = SymCrypt.Decrypt(connectionString, "<encryption-key>")
+            connectionString = SymCrypt.Decrypt(connectionString, "YOUR_ENCRYPTION_KEY")
         End If
         factory = DbProviderFactories.GetFactory("System.Data.SqlClient")
     End Sub
@@ -649,7 +649,7 @@ Public Class DBUtility
     Public Sub New(ByVal config As Boolean, ByVal Serial As String)
         If config Then
             connectionString = ConfigurationManager.AppSettings("LinqToSQL")
-            connectionString = SymCrypt.Decrypt(connectionString, "<encryption-key>")
+            connectionString = SymCrypt.Decrypt(connectionString, "YOUR_ENCRYPTION_KEY")
             factory = DbProviderFactories.GetFactory("System.Data.SqlClient")
         Else
             Throw New Exception("Connot create a DBUtility object")
@@ -848,7 +848,7 @@ End Class
 
 
 Public Class EntitlementInfo
-    Inherits QuickDataAccess
+    Inherits DBUtility
 
     Public Sub New(ByVal constr As String)
         MyBase.New(constr)

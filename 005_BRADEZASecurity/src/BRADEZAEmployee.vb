@@ -288,7 +288,7 @@ Public Class BRADEZAEmployee
                     EMPTYPE = rst(2)
                 End If
                 If Not IsDBNull(rst(3)) Then
-                    Union = 3
+                    Union = rst(3)
                 End If
                 If Not IsDBNull(rst(4)) Then
                     Department = rst(4)
@@ -1033,6 +1033,18 @@ Public Class BRADEZAEmployee
     '
     '
     '*******************************************************************************
+    Protected Overrides ReadOnly Property PeopleConnection() As OleDbConnection
+        Get
+            Return mConnection
+        End Get
+    End Property
+
+    Protected Overrides ReadOnly Property PeopleNumber() As Integer
+        Get
+            Return mEmployeeNum
+        End Get
+    End Property
+
     Public Sub changeEmployeeInfo()
         ' Saving is done by ChangePersonalInfo of the base type, and this only forwards to it.
         Me.ChangePersonalInfo()
