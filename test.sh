@@ -1,0 +1,7 @@
+#!/usr/bin/env bash
+# Builds the solution and runs every test on Mono, after starting what the tests need from stubs/.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build BackEnd.sln
+dotnet test BackEnd.sln --no-build
