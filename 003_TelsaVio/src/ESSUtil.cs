@@ -1,4 +1,3 @@
-using INFO.Tools;
 using BRADEZADataAccess;
 using System;
 using System.Collections.Generic;

@@ -8,7 +8,6 @@ using System.Data.Linq.Mapping;
 using System.Linq.Expressions;
 using System.Data.Linq;
 using System.Web;
-using TelsaVio.Linq;
 
 
 namespace TelsaVio

@@ -3,7 +3,6 @@ using System.IO;
 using System.Text;
 using System.Web;
 using System.Data;
-using TelsaVio.IHRDAL;
 
 namespace TelsaVio
 {
