@@ -40,10 +40,9 @@ namespace SybeRen
             if (node == null)
                 throw (new System.InvalidOperationException("appSettings section not found"));
 
-            // "//add" searches the whole document, not only appSettings, and returns the first
-            // match. A missing key throws NullReferenceException, and a key containing an
-            // apostrophe breaks the XPath.
-            return (node.SelectSingleNode("//add[@key='" + key + "']").Attributes["value"].Value);
+            // A missing key throws NullReferenceException, and a key containing an apostrophe
+            // breaks the XPath.
+            return (node.SelectSingleNode("add[@key='" + key + "']").Attributes["value"].Value);
         }
         #endregion
 
@@ -66,7 +65,7 @@ namespace SybeRen
             try
             {
                 // SELECT THE DESIRED 'ADD' NODE WHOSE KEY ATTRIBUTE EQUALS THE PASSED-IN VALUE
-                XmlElement setting = (XmlElement)node.SelectSingleNode("//add[@key='" + key + "']");
+                XmlElement setting = (XmlElement)node.SelectSingleNode("add[@key='" + key + "']");
 
                 if (setting != null)
                 {
@@ -133,7 +132,7 @@ namespace SybeRen
                 {
                     // Always loads through ConfigType, never from a given path. A missing key
                     // makes RemoveChild throw, which is caught and returns false.
-                    node.RemoveChild(node.SelectSingleNode("//add[@key='" + elementKey + "']"));
+                    node.RemoveChild(node.SelectSingleNode("add[@key='" + elementKey + "']"));
                     this.saveConfigDoc(xmlDoc, this.docName);
                     return (true);
                 }

@@ -63,8 +63,8 @@ namespace SybeRen
             p.Start();
 
             string StdOut = p.StandardOutput.ReadToEnd();
-            // Only empty standard output counts as failure; the exit code is not read.
-            if (StdOut == null || StdOut == "")
+            p.WaitForExit();
+            if (StdOut == null || StdOut == "" || p.ExitCode != 0)
             {
                 ErrorMessage += "Unable to set permissions on " + Pathname + 
                     " for " + Username;

@@ -6,7 +6,6 @@ using CYRETOR.Encryption;
 using System.Security.Cryptography;
 using Microsoft.Win32;
 using Microsoft.Web.Administration;
-using Campari.Software.Core;
 using System.ServiceProcess;
 using System.Data.SqlClient;
 using System.Data.OleDb;

@@ -332,18 +332,10 @@ namespace SybeRen
                     {
                         apc.ProcessModel.IdentityType = identityType;
                     }
-                    // An empty or null version leaves the runtime version at the IIS default
-                    // rather than choosing No Managed Code, despite what the summary says.
-                    if (!String.IsNullOrEmpty(managedRuntimeVersion))
-                    {
-                        apc.ManagedRuntimeVersion = managedRuntimeVersion;
-                    }
+                    apc.ManagedRuntimeVersion = managedRuntimeVersion ?? "";
                     apc.AutoStart = true;
                     apc.Enable32BitAppOnWin64 = true;
                     apc.ManagedPipelineMode = ManagedPipelineMode.Classic;
-                    // A queue length of 0 is written as given; IIS validates the range on commit,
-                    // so a value outside its allowed range makes CommitChanges throw.
-                    apc.QueueLength = 0;
                     serverManager.CommitChanges();
                 }
             }
@@ -506,9 +498,7 @@ namespace SybeRen
 
                             vdirDefault.Path = virtualDirectoryPath;
                             vdirDefault.PhysicalPath = physicalPath;
-                            // userName is read for its Length before the null check, so a null
-                            // userName throws here; the default is an empty string.
-                            if (userName.Length > 0 && !String.IsNullOrEmpty(userName))
+                            if (!String.IsNullOrEmpty(userName))
                             {
                                 if (String.IsNullOrEmpty(password))
                                 {
@@ -530,7 +520,7 @@ namespace SybeRen
                             VirtualDirectory vdirDefault = app.VirtualDirectories.CreateElement();
                             vdirDefault.Path = virtualDirectoryPath;
                             vdirDefault.PhysicalPath = physicalPath;
-                            if (userName.Length > 0 && !String.IsNullOrEmpty(userName))
+                            if (!String.IsNullOrEmpty(userName))
                             {
                                 if (String.IsNullOrEmpty(password))
                                 {
@@ -701,17 +691,15 @@ namespace SybeRen
                         // An indexer failure is treated the same as a missing application.
                         try
                         {
-                         app= site.Applications[application];
+                         app= site.Applications["/" + application];
                         }
                         catch
                         {
                         }
                         if (app == null)
                         {
-                            // application is given without a leading slash and is prefixed here,
-                            // yet the lookup above uses it as passed, so "hr" misses there and
-                            // "/hr" gets a double slash on this path. A newly created application
-                            // takes physicalPath as its root directory too.
+                            // application is given without a leading slash. A newly created
+                            // application takes physicalPath as its root directory too.
                             site.Applications.Add("/" + application, physicalPath);
                             app = site.Applications["/"+application];
                         }
