@@ -3,6 +3,7 @@ using System.IO;
 using System.IO.Compression;
 using System.Net;
 using System.Net.Sockets;
+using System.Runtime.CompilerServices;
 using System.Threading;
 using Xunit;
 
@@ -21,6 +22,9 @@ namespace SybeRen.Tests
         static Fixture()
         {
             Environment.SetEnvironmentVariable("PATH", Path.GetDirectoryName(typeof(Fixture).Assembly.Location) + Path.PathSeparator + Environment.GetEnvironmentVariable("PATH"));
+            // Prerequisits reads BaseURL (App.config) once; read it before a test makes this domain a web site's,
+            // whose settings come from the site's web.config.
+            RuntimeHelpers.RunClassConstructor(typeof(Prerequisits).TypeHandle);
         }
 
         protected Fixture()
