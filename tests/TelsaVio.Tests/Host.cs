@@ -24,7 +24,9 @@ namespace TelsaVio.Tests
 
         static Host()
         {
-            ConnectionString = CYRETOR.Encryption.SymCrypt.Decrypt(System.Configuration.ConfigurationManager.AppSettings["LinqToSQL"], "YOUR_ENCRYPTION_KEY");
+            // LINQTOSQL, when set, points the tests at another stand-in instance.
+            ConnectionString = Environment.GetEnvironmentVariable("LINQTOSQL")
+                ?? CYRETOR.Encryption.SymCrypt.Decrypt(System.Configuration.ConfigurationManager.AppSettings["LinqToSQL"], "YOUR_ENCRYPTION_KEY");
             AppDomain.CurrentDomain.SetData(".appPath", Folder + Path.DirectorySeparatorChar);
             AppDomain.CurrentDomain.SetData(".appVPath", "/");
             AppDomain.CurrentDomain.SetData(".appId", "ESS");
