@@ -4,6 +4,7 @@ using System.Web;
 using System.Web.Hosting;
 using System.Web.SessionState;
 using BRADEZADataAccess;
+using SybeRen;
 using TelsaVio;
 
 namespace Example
@@ -81,6 +82,35 @@ namespace Example
             string folder = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ".."));
             var site = (Site)ApplicationHost.CreateApplicationHost(typeof(Site), "/", folder);
             site.Run();
+            Update(folder);
+        }
+
+        /// <summary>
+        /// The updater's part: put the ESS site into IIS (the IIS stand-in keeps its configuration in a file of
+        /// the example's own), then read and change a setting in a copy of the site's web.config.
+        /// </summary>
+        static void Update(string folder)
+        {
+            string iisConfig = Path.Combine(folder, "bin", "applicationHost.config");
+            File.Delete(iisConfig);
+            Environment.SetEnvironmentVariable("IIS_APPLICATIONHOST_CONFIG", iisConfig);
+            string siteDir = Path.Combine(folder, "bin", "ess");
+            Directory.CreateDirectory(siteDir);
+            File.Copy(Path.Combine(folder, "web.config"), Path.Combine(siteDir, "web.config"), true);
+
+            IIS7Plus.CreateAppPool("ihrwebdn", true);
+            IIS7Plus.CreateSite(siteDir, "ess.local", "ESS", "ihrwebdn");
+            IIS7Plus.AddVirtualDirectory("ESS", "ihrwebdn", "/ihrwebdn", siteDir, "", "");
+            IIS7Plus.AssignSiteToPool(siteDir, "ESS", "ihrwebdn");
+            Console.WriteLine("IIS: site ESS (id " + IIS7Plus.GetSiteIdByHostName("ess.local") + ") exists: "
+                + IIS7Plus.IsWebsiteExists("ESS") + "; pool ihrwebdn exists: " + Prerequisits.ApplicatonPoolExists("ihrwebdn"));
+
+            AppConfig config = new AppConfig();
+            Console.WriteLine("web.config Logging = " + config.GetValue("Logging", siteDir));
+            config.SetValue("Logging", "off", siteDir);
+            config.SetValue("UpdaterVersion", "5.0", siteDir);
+            Console.WriteLine("web.config Logging = " + config.GetValue("Logging", siteDir)
+                + ", UpdaterVersion = " + config.GetValue("UpdaterVersion", siteDir));
         }
     }
 }
