@@ -153,8 +153,9 @@ static class Server
                 byte nl = r.Byte();
                 if (nl == 0x80 || nl == 0xFF) break;   // a further RPC in the same request: not used by the project
                 string pname = r.Unicode(nl); byte st = r.Byte();
+                if (Session.Trace) Session.Log($"RPC param {pname} type 0x{r.Peek():X2}");
                 var (v, pg, back) = r.TypedValue();
-                ps.Add(new RpcParam { Name = pname.TrimStart('@').ToLowerInvariant(), Value = v, PgType = pg, Back = back, Out = (st & 1) != 0 });
+                ps.Add(new RpcParam { Name = pname.TrimStart('@').ToLowerInvariant(), Written = pname, Value = v, PgType = pg, Back = back, Out = (st & 1) != 0 });
             }
         }
         catch (TsqlException ex) { s.Out.Message(true, ex.Number, ex.Message, 16); s.Out.Done(0xFE, 2, 0, 0); return; }

@@ -14,7 +14,7 @@ public sealed class Var
     public Var(string type, object v) { Type = type; Value = Session.Conv(v, type); }
 }
 
-public sealed class RpcParam { public string Name; public object Value; public string PgType; public ColType Back; public bool Out; }
+public sealed class RpcParam { public string Name, Written; public object Value; public string PgType; public ColType Back; public bool Out; }
 
 sealed class Frame
 {
@@ -90,7 +90,7 @@ public sealed class Session : IDisposable
         RunText(stmt, f);
         Out.ReturnStatus(0);
         for (int k = 0; k < ps.Count; k++)
-            if (ps[k].Out) Out.ReturnValue(k + ordinalBase, "@" + ps[k].Name, ps[k].Back, f.Vars[ps[k].Name].Value);
+            if (ps[k].Out) Out.ReturnValue(k + ordinalBase, ps[k].Written, ps[k].Back, f.Vars[ps[k].Name].Value);
     }, true);
 
     /// <summary>A stored procedure called by name (CommandType.StoredProcedure).</summary>
@@ -100,7 +100,7 @@ public sealed class Session : IDisposable
         var (rc, nf) = CallProc(proc, ps.Select(p => (p.Name, p.Value, false)).ToList());
         Out.ReturnStatus(rc);
         for (int k = 0; k < ps.Count; k++)
-            if (ps[k].Out) Out.ReturnValue(k, "@" + ps[k].Name, ps[k].Back, nf.Vars.TryGetValue(ps[k].Name, out var v) ? v.Value : null);
+            if (ps[k].Out) Out.ReturnValue(k, ps[k].Written, ps[k].Back, nf.Vars.TryGetValue(ps[k].Name, out var v) ? v.Value : null);
     }, true);
 
     public void TmBegin()

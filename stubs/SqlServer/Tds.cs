@@ -163,7 +163,7 @@ public sealed class TokenWriter
         return (days, (uint)ticks);
     }
     public static DateTime TdsToDateTime(int days, uint ticks) =>
-        Base1900.AddDays(days).AddTicks((long)Math.Round(ticks * 10000 / 3.0, MidpointRounding.AwayFromZero) * 10);
+        Base1900.AddDays(days).AddTicks((long)Math.Round((long)ticks * 10000 / 3.0, MidpointRounding.AwayFromZero) * 10);
 }
 
 /// <summary>Reads a request's payload.</summary>
@@ -173,6 +173,7 @@ public sealed class PayloadReader
     public PayloadReader(byte[] data, int pos = 0) { b = data; Pos = pos; }
     public bool More => Pos < b.Length;
     public byte Byte() => b[Pos++];
+    public byte Peek() => b[Pos];
     public ushort UShort() { var v = BitConverter.ToUInt16(b, Pos); Pos += 2; return v; }
     public int Int() { var v = BitConverter.ToInt32(b, Pos); Pos += 4; return v; }
     public uint UInt() { var v = BitConverter.ToUInt32(b, Pos); Pos += 4; return v; }

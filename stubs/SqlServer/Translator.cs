@@ -452,7 +452,8 @@ public sealed class Translator
         var p = new Parser(toks);
         var f = p.ParseFunction();
         var tr = new Translator { PlPg = true, TableVars = f.TableVars };
-        string pars = string.Join(", ", f.Params.Select(x => Q("@" + x.Name) + " " + x.Type.Pg(true) +
+        // string parameters are text (a text argument has no implicit cast to citext); the body sees citext copies
+        string pars = string.Join(", ", f.Params.Select(x => (f.Inline != null ? Q("@" + x.Name) + " " : "") + (x.Type.IsString ? "text" : x.Type.Pg(true)) +
             (x.Default != null ? " DEFAULT " + tr.Sub(x.Default, 0, x.Default.Count) : "")));
         string head = "DROP FUNCTION IF EXISTS dbo." + Q(f.Name) + " CASCADE;\nCREATE FUNCTION dbo." + Q(f.Name) + "(" + pars + ")";
         if (f.Inline != null)
@@ -466,6 +467,7 @@ public sealed class Translator
                    ") LANGUAGE sql AS $fn$ " + body + " $fn$";
         }
         var decl = new StringBuilder(); var code = new StringBuilder();
+        for (int k = 0; k < f.Params.Count; k++) decl.Append(Q("@" + f.Params[k].Name) + " " + f.Params[k].Type.Pg(true) + " := $" + (k + 1) + ";\n");
         string ret;
         if (f.RetTable != null)
         {
