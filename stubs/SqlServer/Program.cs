@@ -158,7 +158,7 @@ static class Server
                 ps.Add(new RpcParam { Name = pname.TrimStart('@').ToLowerInvariant(), Written = pname, Value = v, PgType = pg, Back = back, Out = (st & 1) != 0 });
             }
         }
-        catch (TsqlException ex) { s.Out.Message(true, ex.Number, ex.Message, 16); s.Out.Done(0xFE, 2, 0, 0); return; }
+        catch (Exception ex) { s.Out.Message(true, ex is TsqlException te ? te.Number : 50000, ex.Message, 16); s.Out.Done(0xFE, 2, 0, 0); return; }
         if (procId == 10 || (proc != null && proc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase)))
             s.ExecuteSql(ps[0].Value as string ?? "", ps.Skip(2).ToList(), 2);
         else if (procId != 0) { s.Out.Message(true, 50000, $"system procedure id {procId} is not supported by the stand-in", 16); s.Out.Done(0xFE, 2, 0, 0); }

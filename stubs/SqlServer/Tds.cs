@@ -223,7 +223,7 @@ public sealed class PayloadReader
                         0x6E => len == 4 ? Int() / 10000m : (((long)Int() << 32) | UInt()) / 10000m,
                         _ => new Guid(Bytes(16))
                     };
-                    if (t == 0x26 && len == 1) v = (decimal)(byte)v;
+                    if (t == 0x26 && len == 1) v = Convert.ToDecimal(v);
                     return (v, pg, back);
                 }
             case 0x6A: case 0x6C:
