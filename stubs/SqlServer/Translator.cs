@@ -397,6 +397,8 @@ public sealed class Translator
             if (w == "INTO" && (prev == null || !prev.Is("INSERT", "MERGE")) && next != null && (next.Kind == K.Temp || (next.Kind == K.Var && TableVars.Contains(next.Low))))
             { Put("INTO TEMP"); continue; }
             if (w == "CURRENT_TIMESTAMP") { Put("getdate()"); continue; }
+            if (w == "INSERT" && next != null && !next.Is("INTO")) { Put("insert into"); continue; }
+            if (w == "DELETE" && next != null && !next.Is("FROM") && (prev == null || !prev.Is("ON"))) { Put("delete from"); continue; }
             if (next != null && next.Op("("))
             {
                 int e = Match(t, i + 1);
