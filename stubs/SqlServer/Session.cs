@@ -334,7 +334,7 @@ public sealed class Session : IDisposable
         }
         int curCmd = t[0].Is("SELECT") ? 0xC1 : t[0].Is("INSERT") ? 0xC3 : t[0].Is("DELETE") ? 0xC4 : t[0].Is("UPDATE") ? 0xC5 : 0;
         using var cmd = Cmd(sql, f);
-        using var r = cmd.ExecuteReader();
+        using var r = Execute(cmd);
         bool anyRows = false;
         do
         {
@@ -453,6 +453,21 @@ public sealed class Session : IDisposable
         return c;
     }
 
+    /// <summary>Runs a command; outside a transaction, a string parameter whose type PostgreSQL cannot tell is retried as text.</summary>
+    NpgsqlDataReader Execute(NpgsqlCommand c)
+    {
+        for (int tries = 0; ; tries++)
+        {
+            try { return c.ExecuteReader(); }
+            catch (PostgresException e) when (e.SqlState == "42P18" && Tx == null && tries < c.Parameters.Count)
+            {
+                var m = System.Text.RegularExpressions.Regex.Match(e.MessageText, @"\$(\d+)");
+                if (!m.Success) throw;
+                c.Parameters[int.Parse(m.Groups[1].Value) - 1].NpgsqlDbType = NpgsqlDbType.Text;
+            }
+        }
+    }
+
     static NpgsqlParameter Param(string type, object v)
     {
         var t = type switch
@@ -485,7 +500,7 @@ public sealed class Session : IDisposable
     List<object[]> Rows(Sql sql, Frame f)
     {
         using var c = Cmd(sql, f);
-        using var r = c.ExecuteReader();
+        using var r = Execute(c);
         var rows = new List<object[]>();
         do { if (r.FieldCount > 0) rows = ReadAll(r); } while (r.NextResult());
         return rows;

@@ -350,7 +350,7 @@ public sealed class Translator
                 case K.Var:
                     if (TableVars.Contains(k.Low) || PlPg) Put(Q("@" + k.Low));
                     else if (VarTypes != null) Put("CAST(NULL AS " + (VarTypes.TryGetValue(k.Low, out var vt) ? vt : "text") + ")");
-                    else { res.Params.Add("@" + k.Low); Put("$" + res.Params.Count); }
+                    else { res.Params.Add("@" + k.Low); Put("$" + res.Params.Count + (next != null && next.Is("IS") ? "::text" : "")); }
                     continue;
                 case K.SysVar:
                     switch (k.Low)
