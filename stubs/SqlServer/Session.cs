@@ -580,8 +580,9 @@ public sealed class Session : IDisposable
 
     // ------------------------------------------------------------ results
 
+    /// <summary>The result column's name as the T-SQL wrote it; "" for an expression without an alias, as in SQL Server.</summary>
     static string ColName(string n, Sql sql) =>
-        n == "?column?" ? "" : sql.Aliases.TryGetValue(n, out var a) ? a : Translator.DdlNames.TryGetValue(n, out var d) ? d : sql.Idents.TryGetValue(n, out var i) ? i : n;
+        sql.Aliases.TryGetValue(n, out var a) ? a : Translator.DdlNames.TryGetValue(n, out var d) ? d : sql.Idents.TryGetValue(n, out var i) ? i : "";
 
     void Send(NpgsqlDataReader r, List<object[]> rows, Sql sql, bool inProc)
     {

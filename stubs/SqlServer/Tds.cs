@@ -169,6 +169,8 @@ public sealed class TokenWriter
 /// <summary>Reads a request's payload.</summary>
 public sealed class PayloadReader
 {
+    static readonly Encoding Ansi = GetAnsi();
+    static Encoding GetAnsi() { Encoding.RegisterProvider(CodePagesEncodingProvider.Instance); return Encoding.GetEncoding(1252); }
     readonly byte[] b; public int Pos;
     public PayloadReader(byte[] data, int pos = 0) { b = data; Pos = pos; }
     public bool More => Pos < b.Length;
@@ -265,7 +267,7 @@ public sealed class PayloadReader
                     byte[] data;
                     if (max == 0xFFFF) data = Plp();
                     else { int len = UShort(); data = len == 0xFFFF ? null : Bytes(len); }
-                    return (data == null ? null : uni ? Encoding.Unicode.GetString(data) : Encoding.Latin1.GetString(data), "citext", back);
+                    return (data == null ? null : uni ? Encoding.Unicode.GetString(data) : Ansi.GetString(data), "citext", back);
                 }
             case 0xA5: case 0xAD:
                 {
@@ -280,7 +282,7 @@ public sealed class PayloadReader
                     int len = Int();
                     var data = len < 0 ? null : Bytes(len);
                     if (t == 0x22) return (data, "bytea", ColType.Of(ColType.VarBin, 0xFFFF));
-                    return (data == null ? null : t == 0x63 ? Encoding.Unicode.GetString(data) : Encoding.Latin1.GetString(data), "citext", ColType.Of(ColType.NVarChar, 0xFFFF));
+                    return (data == null ? null : t == 0x63 ? Encoding.Unicode.GetString(data) : Ansi.GetString(data), "citext", ColType.Of(ColType.NVarChar, 0xFFFF));
                 }
             default: throw new TsqlException($"parameter type 0x{t:X2} is not supported by the stand-in");
         }
