@@ -47,7 +47,7 @@ using (var boot = new NpgsqlConnection(cs + ";Pooling=false"))
     boot.Open();
     new NpgsqlCommand(File.ReadAllText(Path.Combine(here, "bootstrap.sql")), boot).ExecuteNonQuery();
     using var names = new NpgsqlCommand("SELECT DISTINCT a.attname::text FROM pg_attribute a JOIN pg_class c ON c.oid = a.attrelid JOIN pg_namespace n ON n.oid = c.relnamespace WHERE n.nspname IN ('dbo', 'sys') AND a.attnum > 0", boot).ExecuteReader();
-    while (names.Read()) Translator.DdlNames.TryAdd(names.GetString(0), names.GetString(0));   // catalog views' columns
+    while (names.Read()) Translator.CatalogNames.Add(names.GetString(0));   // catalog views' columns
 }
 NpgsqlConnection.ClearAllPools();
 using (var session = new Session(cs))

@@ -582,7 +582,8 @@ public sealed class Session : IDisposable
 
     /// <summary>The result column's name as the T-SQL wrote it; "" for an expression without an alias, as in SQL Server.</summary>
     static string ColName(string n, Sql sql) =>
-        sql.Aliases.TryGetValue(n, out var a) ? a : Translator.DdlNames.TryGetValue(n, out var d) ? d : sql.Idents.TryGetValue(n, out var i) ? i : "";
+        sql.Aliases.TryGetValue(n, out var a) ? a : sql.Idents.TryGetValue(n, out var i) ? i : Translator.DdlNames.TryGetValue(n, out var d) ? d :
+        sql.Others.TryGetValue(n, out var o) ? o : Translator.CatalogNames.Contains(n) ? n : "";
 
     void Send(NpgsqlDataReader r, List<object[]> rows, Sql sql, bool inProc)
     {

@@ -10,13 +10,14 @@ public sealed class Sql
 {
     public string Text;
     public List<string> Params = new();                         // the variable behind each $n ("@name", "@@rowcount")
-    public Dictionary<string, string> Aliases = new(), Idents = new();   // lower case -> as the T-SQL wrote it
+    public Dictionary<string, string> Aliases = new(), Idents = new(), Others = new();   // lower case -> as written (select list, elsewhere)
 }
 
 public sealed class Translator
 {
     /// <summary>Column and alias names as the DDL wrote them, to give result columns their T-SQL case.</summary>
     public static readonly ConcurrentDictionary<string, string> DdlNames = new();
+    public static readonly HashSet<string> CatalogNames = new();   // columns of bootstrap.sql's catalog views
     static readonly ConcurrentDictionary<string, Sql> Cache = new();
 
     public bool PlPg;                    // variables become "@name" identifiers (PL/pgSQL) instead of $n parameters
@@ -24,6 +25,7 @@ public sealed class Translator
     public Dictionary<string, string> VarTypes;   // with NullVars: variables become typed NULLs (to learn result types)
     StringBuilder sb = new();
     readonly Sql res = new();
+    bool inSel;   // in a select list
 
     static readonly HashSet<string> NotAliasPrev = new(StringComparer.OrdinalIgnoreCase) {
         "SELECT","FROM","WHERE","AND","OR","NOT","IS","IN","LIKE","THEN","ELSE","WHEN","CASE","AS","ON","BY","SET","VALUES",
@@ -89,7 +91,7 @@ public sealed class Translator
     void Name(Tok k, bool record = true)
     {
         string low = k.Low;
-        if (record) res.Idents.TryAdd(low, k.Text);
+        if (record) (inSel ? res.Idents : res.Others).TryAdd(low, k.Text);
         Put(k.Kind == K.Name || QuoteWords.Contains(low) ? Q(low) : low);
     }
 
@@ -117,7 +119,7 @@ public sealed class Translator
         res.Text = sb.ToString();
         if (ddl)
         {
-            foreach (var kv in res.Idents) DdlNames.TryAdd(kv.Key, kv.Value);
+            foreach (var kv in res.Idents.Concat(res.Others)) DdlNames.TryAdd(kv.Key, kv.Value);
             foreach (var kv in res.Aliases) DdlNames.TryAdd(kv.Key, kv.Value);
         }
         return res;
@@ -320,7 +322,7 @@ public sealed class Translator
 
     public void Emit(List<Tok> t, int a, int b)
     {
-        string top = null; bool inOrderBy = false;
+        string top = null; bool inOrderBy = false, keepSel = inSel; inSel = false;
         for (int i = a; i < b; i++)
         {
             var k = t[i];
@@ -377,6 +379,8 @@ public sealed class Translator
             }
             // a word
             string w = k.Text.ToUpperInvariant();
+            if (w == "SELECT") inSel = true;
+            else if (w is "FROM" or "INTO" or "WHERE" or "UNION" or "ORDER" or "GROUP") inSel = false;
             if (prev != null && prev.Op(".")) { Name(k); continue; }
             if (w == "TOP" && prev != null && prev.Is("SELECT", "DISTINCT", "ALL"))
             {
@@ -444,6 +448,7 @@ public sealed class Translator
             Name(k);
         }
         if (top != null) Put("LIMIT " + top);
+        inSel = keepSel;
     }
 
     // ---------------------------------------------------------------- functions: T-SQL -> PL/pgSQL
