@@ -157,7 +157,7 @@ public sealed class Translator
         Name(el[0]); i = 1;
         var p = new Parser(el.GetRange(i, el.Count - i));
         var ts = p.ParseType();
-        int consumed = el.Count - i - RestCount(p);
+        int consumed = el.Count - i - p.Remaining;
         i += consumed;
         Put(ts.Pg(true));
         while (i < el.Count)
@@ -193,8 +193,6 @@ public sealed class Translator
         }
     }
 
-    static int RestCount(Parser p) => p.Remaining;
-
     static int DefaultEnd(List<Tok> el, int i)
     {
         if (el[i].Op("(")) return Match(el, i) + 1;
@@ -218,7 +216,7 @@ public sealed class Translator
         }
         int end = el.Count;
         for (int k = i; k < el.Count - 2; k++) if (el[k].Is("NOT") && el[k + 1].Is("FOR") && el[k + 2].Is("REPLICATION")) { end = k; break; }
-        var rest = el.GetRange(i, end - i).Where((x, idx) => true).ToList();
+        var rest = el.GetRange(i, end - i);
         // CHECK NOT FOR REPLICATION (expr) has the clause before the expression
         int nfr = rest.FindIndex(x => x.Is("REPLICATION"));
         if (nfr > 0) rest.RemoveRange(nfr - 2, 3);
