@@ -3,5 +3,6 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+bash stubs/SqlServer/start.sh
 dotnet build BackEnd.sln
 dotnet test BackEnd.sln --no-build

@@ -40,7 +40,7 @@ namespace Example
 
             // HR adds the employee, his e-mail and his user account.
             using (var employees = new EmployeeRepository())
-                employees.AddEmployee(new HREMP { ED_COMPNO = "001", ED_EMPNBR = Empnbr, ED_FNAME = "JOHN", ED_SURNAME = "SMITH", ED_EMP = "A", ED_DOH = new DateTime(2015, 4, 1) });
+                employees.AddEmployee(new HREMP { ED_COMPNO = "001", ED_EMPNBR = Empnbr, ED_FNAME = "JOHN", ED_SURNAME = "SMITH", ED_EMP = "A", ED_PROV = "ON", ED_DOH = new DateTime(2015, 4, 1) });
             using (var emails = new EmailRepository())
                 emails.AddEmail(new HR_EMAIL { EM_COMPNO = "001", EM_USERID = UserID, EM_ADDRESS = "john.smith@example.org", EM_RECEIVE = true, EM_SEND = true });
             using (var users = new UsersRepository())

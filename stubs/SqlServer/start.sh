@@ -8,9 +8,12 @@
 set -euo pipefail
 HERE=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 PORT=${SQLSTUB_PORT:-14330}
-LOG=${SQLSTUB_LOG:-/tmp/sqlserver-stub.log}
-export SQLSTUB_READY=${SQLSTUB_READY:-/tmp/sqlserver-stub.ready}
-PIDFILE=/tmp/sqlserver-stub.pid
+# Another port is another instance, with its own database, marker, log and pid file.
+[[ $PORT == 14330 ]] && SUFFIX="" || SUFFIX=".$PORT"
+export SQLSTUB_DATABASE=${SQLSTUB_DATABASE:-infohrdb${SUFFIX/./_}}
+LOG=${SQLSTUB_LOG:-/tmp/sqlserver-stub$SUFFIX.log}
+export SQLSTUB_READY=${SQLSTUB_READY:-/tmp/sqlserver-stub$SUFFIX.ready}
+PIDFILE=/tmp/sqlserver-stub$SUFFIX.pid
 PGPASS=${SQLSTUB_PGPASSWORD:-postgres}
 export SQLSTUB_PORT=$PORT SQLSTUB_PG="Host=127.0.0.1;Port=5432;Username=postgres;Password=$PGPASS"
 fail() { echo "stubs/SqlServer/start.sh: $*" >&2; exit 1; }
