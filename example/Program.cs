@@ -36,7 +36,7 @@ namespace Example
             ctx.Session["UserID"] = UserID;
             ctx.Session["glbLEE_ID"] = Empnbr.ToString();
             ctx.Session["UserEmpnbr"] = Empnbr.ToString();
-            ctx.Session["MyCulture"] = "en-CA";
+            ctx.Session["MyCulture"] = new System.Globalization.CultureInfo("en-US");
 
             // HR adds the employee, his e-mail and his user account.
             using (var employees = new EmployeeRepository())
@@ -64,7 +64,7 @@ namespace Example
                     VT_COMPNO = "001", VT_EMPNBR = Empnbr, VT_EMPNAME = "SMITH, JOHN", VT_REASON_TABL = "ATTREAS", VT_REASON = "VAC",
                     VT_FROM = new DateTime(2026, 12, 21), VT_TO = new DateTime(2026, 12, 21), VT_HRS = 8, VT_SUPER = 1000,
                     VT_SUPEREMAIL = "boss@example.org", VT_EMPEMAIL = "john.smith@example.org", VT_USERID = UserID, VT_LUSER = UserID,
-                    VT_REQDATE = DateTime.Today, VT_APPROVED = "SUBMITTED"
+                    VT_REQDATE = DateTime.Today, VT_APPROVED = "SUBMITTED", VT_ISSCHEDULEREQ = false
                 };
                 req = RequestRepository.ValidateRequest(req);
                 Console.WriteLine("Request check: " + Messages.GetMessage(req.ObjectState).Message);

@@ -47,7 +47,7 @@ namespace TelsaVio.Tests
             ctx.Session["UserID"] = userid;
             ctx.Session["glbLEE_ID"] = (shownEmpnbr ?? empnbr).ToString();
             ctx.Session["UserEmpnbr"] = empnbr.ToString();
-            ctx.Session["MyCulture"] = "en-CA";
+            ctx.Session["MyCulture"] = new System.Globalization.CultureInfo("en-US");
             return ctx;
         }
     }
