@@ -258,7 +258,7 @@ namespace TelsaVio
         public double SumOfHoursPerDay(int empnbr)
         {
             
-            double? sumhrs = GetCurrentJobs().Select(j => ((double)j.JH_DHRS.Value)).Sum();
+            double? sumhrs = GetCurrentJobs(empnbr).Select(j => ((double)j.JH_DHRS.Value)).Sum();
 
             if (sumhrs != null )
             {

@@ -720,7 +720,7 @@ namespace TelsaVio
                
                     
                     strLog = "<h4>Request Details</h4>";
-                    strLog = "<h5>User/System Actions</h5><ul>";
+                    strLog += "<h5>User/System Actions</h5><ul>";
                       
 
                     if (xH)
