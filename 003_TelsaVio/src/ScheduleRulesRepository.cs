@@ -142,11 +142,9 @@ namespace TelsaVio
             Commit = c;
         }
 
-        /// <summary>
-        /// This constructor leaves _ctx unset, so DBContextSch creates a context on first use.
-        /// </summary>
         public ScheduleRulesRepository(string serial, string empnbr, string loginempnbr, string userid, bool c)
         {
+            _ctx = INFOHRDBDataContext.CreateContext();
             Serial = serial;
             UserID = userid;
             EmpNbr = empnbr;

@@ -100,6 +100,17 @@ namespace TelsaVio.Tests
         }
 
         [Fact]
+        public void ExtendedStringPastTheVacationYearPricesDaysAtTheRequestedHours()
+        {
+            Host.SignIn("sch1", Boss, "S/N - 2296W");
+            // Emp's vacation year ends Tuesday: a VAC request from Wednesday turns the schedule off.
+            string s = ScheduleDetailsRepository.ToExtendedString(Emp, "VAC", Wed, Thu, false, false, 5, true, false);
+            Assert.Contains("<li>Turning off schedule</li>", s);
+            Assert.EndsWith("<tr><td>2</td><td colspan='2' align='right'>Total Hours: </td><td>10 hours(s)<td></tr></tfoot></table>", s);
+            Assert.DoesNotContain("Turning off", ScheduleDetailsRepository.ToExtendedString(Emp, "SICK", Wed, Thu, false, false, 5, true, false));
+        }
+
+        [Fact]
         public void RequestExceedingTheDaysScheduledHours()
         {
             using (var db = new ScheduleDetailsRepository(true))

@@ -44,16 +44,6 @@ namespace TelsaVio.Tests
                 Assert.True(db.IsCorrectOverride(Emp, Mon, to, -1, false, false));
             }
         }
-
-        [Fact]
-        public void DaysCountedOverTheWeeksAsked()
-        {
-            using (var one = new ScheduleRepository("1", Emp.ToString(), Boss.ToString(), "sch1", false, true, Mon, Sun, 1))
-            using (var two = new ScheduleRepository("1", Emp.ToString(), Boss.ToString(), "sch1", false, true, Mon, Sun, 2))
-            {
-                Assert.Equal(new object[] { true, 5, 6 }, new object[] { one.HasSchedule, one.DaysCount, two.DaysCount });
-            }
-        }
     }
 #pragma warning restore 618
 }

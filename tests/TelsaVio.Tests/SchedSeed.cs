@@ -10,6 +10,7 @@ namespace TelsaVio.Tests
     /// </summary>
     internal static class SchedSeed
     {
+        /// <summary>Boss: division S9, no employee type. Emp: division S9, type S9W, vacation year ending Tuesday.</summary>
         public const int Boss = 9000, Emp = 9001, NoProv = 9002, Spare = 9003;
         public static readonly DateTime Mon = new DateTime(2091, 3, 5), Tue = Mon.AddDays(1), Wed = Mon.AddDays(2),
             Thu = Mon.AddDays(3), Fri = Mon.AddDays(4), Sat = Mon.AddDays(5), Sun = Mon.AddDays(6);
@@ -31,8 +32,8 @@ namespace TelsaVio.Tests
             using (var ctx = INFOHRDBDataContext.CreateContext())
             {
                 var emps = new EmployeeRepository(ctx);
-                emps.AddEmployee(new HREMP { ED_EMPNBR = Boss, ED_SURNAME = "Boss", ED_PROV = "SC" });
-                emps.AddEmployee(new HREMP { ED_EMPNBR = Emp, ED_SURNAME = "Emp", ED_PROV = "SC", ED_DIV = "S9", ED_EMP = "S9W" });
+                emps.AddEmployee(new HREMP { ED_EMPNBR = Boss, ED_SURNAME = "Boss", ED_PROV = "SC", ED_DIV = "S9" });
+                emps.AddEmployee(new HREMP { ED_EMPNBR = Emp, ED_SURNAME = "Emp", ED_PROV = "SC", ED_DIV = "S9", ED_EMP = "S9W", ED_ETDATE = Tue });
                 emps.AddEmployee(new HREMP { ED_EMPNBR = NoProv, ED_SURNAME = "NoProv", ED_PROV = "" });
                 emps.AddEmployee(new HREMP { ED_EMPNBR = Spare, ED_SURNAME = "Spare", ED_PROV = "SC" });
                 var jobs = new JobRepository(ctx);
