@@ -71,7 +71,7 @@ namespace TelsaVio
             string userid,
             bool c)
         {
-
+            this._ctx = INFOHRDBDataContext.CreateContext();
             this.Serial = serial;
             this.UserID = userid;
             this.EmpNbr = empnbr;
@@ -107,7 +107,7 @@ namespace TelsaVio
             string ds,
             bool mgr)
         {
-
+            this._ctx = INFOHRDBDataContext.CreateContext();
             this.Serial = serial;
             this.UserID = userid;
             this.EmpNbr = empnbr;
@@ -303,7 +303,7 @@ namespace TelsaVio
         public int DeleteDashboardRules(int id)
         {
             HR_DASHBOARD_RULE hp = this.GetById(id);
-            DeleteOnSubmit(hp);
+            DeleteOnSubmit(hp, false);
             SubmitChanges();
             return 1;
         }

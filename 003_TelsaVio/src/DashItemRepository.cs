@@ -88,7 +88,7 @@ namespace TelsaVio
         public int DeleteDashItem(string id)
         {
             var target = GetDashItems(id);
-            DeleteOnSubmit(target);
+            DeleteOnSubmit(target, false);
             SubmitChanges();
             return 1;
         }

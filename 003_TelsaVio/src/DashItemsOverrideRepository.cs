@@ -94,7 +94,7 @@ namespace TelsaVio
 		public int DeleteDashItemOverride(string id)
 		{
 			var target = GetDashItem(id);
-			DeleteOnSubmit(target);
+			DeleteOnSubmit(target, false);
 			SubmitChanges();
 			return 1;
 		}
