@@ -289,7 +289,7 @@ namespace TelsaVio
                 }
             }
 
-            Helpers.AddToCache("Exception", ExceptionTable(null), 0);
+            Helpers.AddToCache("Exceptions", ExceptionTable(null), 0);
         }
 
         #region Constructors

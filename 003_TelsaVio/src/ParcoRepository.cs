@@ -117,7 +117,7 @@ namespace TelsaVio
         {
             HRParco e;
             e = GetById(id);
-            DeleteOnSubmit(e);
+            DeleteOnSubmit(e, false);
             SubmitChanges();
             return (1);
         }

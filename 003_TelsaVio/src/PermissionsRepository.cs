@@ -148,7 +148,7 @@ namespace TelsaVio
             IQueryable<HR_SECURE_ACCESS> user;
 
             user = from e in permissions
-                   where e.USERID == GetRightUserName(UserID) && e.HasReadAccess == true
+                   where e.USERID == GetRightUserName(UserID) && e.ACCESSABLE == true
 
                    select e;
             if (user != null)
@@ -164,7 +164,7 @@ namespace TelsaVio
             IQueryable<HR_SECURE_ACCESS> user;
 
             user = from e in permissions
-                   where e.USERID == GetRightUserName(UserID) && e.HasMaintainAccess == true
+                   where e.USERID == GetRightUserName(UserID) && e.Maintainable == true
 
                    select e;
             if (user != null)
@@ -306,7 +306,7 @@ namespace TelsaVio
         public int DeletePermission(int id)
         {
             HR_SECURE_ACCESS  e = GetById(id);
-            DeleteOnSubmit(e);
+            DeleteOnSubmit(e, false);
             SubmitChanges();
             return 1;
         }

@@ -186,7 +186,7 @@ namespace TelsaVio
         {
             HR_SETTING e;
             e = GetById(id);
-            DeleteOnSubmit(e);
+            DeleteOnSubmit(e, false);
             SubmitChanges();
             return (1);
         }

@@ -150,7 +150,7 @@ namespace TelsaVio
         {
             HR_WEBSERVSECURITY e;
             e = GetById(id);
-            DeleteOnSubmit(e);
+            DeleteOnSubmit(e, false);
             SubmitChanges();
             return (1);
         }
