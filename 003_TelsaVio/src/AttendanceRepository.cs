@@ -81,6 +81,7 @@ namespace TelsaVio
         public AttendanceRepository(INFOHRDBDataContext ctx, int empnbr, DateTime pps, DateTime ppe)
             : base(ctx)
         {
+            SetContext(ctx);
             Attendance = GetAttendance(empnbr, pps, ppe);
         }
 
