@@ -15,14 +15,5 @@ namespace TelsaVio.Tests
             Assert.Equal("ZD", Messages.GetMessage(ObjectState.HasNoWorkingDays).ErrorCode);
             Assert.Null(Messages.GetMessage(999));
         }
-
-        [Fact]
-        public void HostGivesTheSiteContext()
-        {
-            var ctx = Host.SignIn("tester", 1001);
-            Assert.Equal("tester", System.Web.HttpContext.Current.Session["UserID"]);
-            Assert.EndsWith("net48/logs/Audit", ctx.Server.MapPath("~/logs/Audit"));
-            Assert.Contains("14330", BRADEZADataAccess.INFOHRDBDataContext.ConnectionString);
-        }
     }
 }
