@@ -23,10 +23,11 @@ namespace TelsaVio.Tests
             return u;
         }
 
-        public static HREMP Emp(int empnbr, string surname, string dept = "U10", string div = "U1", string email = null, string emp = "FT")
+        public static HREMP Emp(int empnbr, string surname, string dept = "U10", string div = "U1", string email = null, string emp = "FT", Action<HREMP> with = null)
         {
             Sql("DELETE FROM HREMP WHERE ED_EMPNBR = {0}", empnbr);
             var e = new HREMP { ED_EMPNBR = empnbr, ED_SURNAME = surname, ED_FNAME = "Ann", ED_DEPTNO = dept, ED_DIV = div, ED_EMAIL = email, ED_EMP = emp };
+            if (with != null) with(e);
             using (var ctx = Ctx()) new EmployeeRepository(ctx).AddEmployee(e);
             return e;
         }
