@@ -110,7 +110,7 @@ namespace TelsaVio
         public int DeleteTemplate(int id)
         {
             HR_TEMPLATE e = GetById(id);
-            DeleteOnSubmit(e);
+            DeleteOnSubmit(e, false);
             SubmitChanges();
             return 1;
         }

@@ -79,7 +79,7 @@ namespace TelsaVio
 
            public List<HR_TIMESHEET> GetTimesheets(string serial, string userid, string where)
            {
-               string qry = "SELECT * FROM HR_TIMESHEET WHERE " + where + " order by ED_SURNAME";
+               string qry = "SELECT * FROM HR_TIMESHEET WHERE " + where + " order by AD_SURNAME";
                var T = _ctx.ExecuteQuery<HR_TIMESHEET>(qry);
                if (T == null) return null;
                return T.ToList();

@@ -320,7 +320,7 @@ public sealed class Translator
 
     public void Emit(List<Tok> t, int a, int b)
     {
-        string top = null; bool inOrderBy = false, keepSel = inSel; inSel = false;
+        string top = null; bool inOrderBy = false, desc = false, keepSel = inSel; inSel = false;
         for (int i = a; i < b; i++)
         {
             var k = t[i];
@@ -335,6 +335,7 @@ public sealed class Translator
                         if (e > i + 1 && t.GetRange(i + 1, e - i - 1).All(x => x.Op(",") || (x.Kind == K.Word && Hints.Contains(x.Text)))) { i = e; continue; }
                         Put("("); Emit(t, i + 1, e); Put(")"); i = e; continue;
                     }
+                    if (inOrderBy && k.Op(",")) { NullsOrder(desc); desc = false; }
                     Put(k.Text switch { "!=" => "<>", "!<" => ">=", "!>" => "<=", _ => k.Text });
                     continue;
                 case K.Str:
@@ -396,6 +397,7 @@ public sealed class Translator
                 if (t.GetRange(i + 2, e - i - 2).All(x => x.Op(",") || (x.Kind == K.Word && Hints.Contains(x.Text)))) { i = e; continue; }
             }
             if (w == "ORDER" && next != null && next.Is("BY")) inOrderBy = true;
+            if (inOrderBy && w is "DESC") desc = true;
             if (w == "INTO" && (prev == null || !prev.Is("INSERT", "MERGE")) && next != null && (next.Kind == K.Temp || (next.Kind == K.Var && TableVars.Contains(next.Low))))
             { Put("INTO TEMP"); continue; }
             if (w == "CURRENT_TIMESTAMP") { Put("getdate()"); continue; }
@@ -445,9 +447,13 @@ public sealed class Translator
             { Put(k.Low); continue; }
             Name(k);
         }
+        if (inOrderBy) NullsOrder(desc);
         if (top != null) Put("LIMIT " + top);
         inSel = keepSel;
     }
+
+    // SQL Server sorts NULL as the lowest value; PostgreSQL as the highest
+    void NullsOrder(bool desc) => Put(desc ? "NULLS LAST" : "NULLS FIRST");
 
     // ---------------------------------------------------------------- functions: T-SQL -> PL/pgSQL
 
