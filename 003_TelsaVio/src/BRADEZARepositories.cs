@@ -277,7 +277,7 @@ namespace TelsaVio
             // and nothing is saved.
             HR_CALREQTRACKING e = new HR_CALREQTRACKING();
             e.CR_CALTYPE = entrytype;
-            e.CR_CCEMAILS = "";
+            e.CR_CCEMAILS = ccemails;
             e.CR_EMPEMAIL = req.VT_EMPEMAIL;
             e.CR_EMPNBR = req.VT_EMPNBR.Value;
             e.CR_SUPEREMPNBR = req.VT_SUPER.Value;

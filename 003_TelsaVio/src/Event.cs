@@ -324,8 +324,8 @@ namespace TelsaVio
                 {
                     EventID = req.VT_REQID,
                     Hours = Math.Abs(Helpers.GetDouble(req.VT_HRS.Value)),
-                    Start = DateTime.Parse(req.VT_DOR.Value.ToString() + " " + Helpers.GetString(req.VT_FTIME)),
-                    End = DateTime.Parse(req.VT_DOR.Value.ToString() + " " + Helpers.GetString(req.VT_TTIME)),
+                    Start = DateTime.Parse(req.VT_DOR.Value.ToString("d") + " " + Helpers.GetString(req.VT_FTIME)),
+                    End = DateTime.Parse(req.VT_DOR.Value.ToString("d") + " " + Helpers.GetString(req.VT_TTIME)),
                     Title = req.VT_EMPNAME + " " + req.REASON_DESC + " " + req.VT_APPROVED,
                     Serial = serial,
                     AllDay = @allDay,

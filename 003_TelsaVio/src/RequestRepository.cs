@@ -1759,7 +1759,7 @@ namespace TelsaVio
             try
             {
                 HR_VACTIMEOFF_REQ req = GetRequestById(id);
-                CopyValues(req, att);
+                CopyValues(att, req);
                 SubmitChanges();
             }
             catch (Exception E) { }
@@ -1805,7 +1805,7 @@ namespace TelsaVio
         public int DeleteRequest(int id)
         {
             HR_VACTIMEOFF_REQ att = GetRequestById(id);
-            this.DeleteOnSubmit(att);
+            this.DeleteOnSubmit(att, false);
             this.SubmitChanges();
 
             WorkTable.CopyRequest(id);
@@ -1991,7 +1991,7 @@ namespace TelsaVio
                     else totalRequest = hrs;
 
                     bool hasW = xW == true ? Helpers.HasWeekend(i, i) : false;
-                    bool hasH = xH == true ? HolidayObject.IsHoliday(i) : false;
+                    bool hasH = xH == true ? HolidayObject.IsHoliday(i, empnbr) : false;
 
 
                     if (!hasH && !hasW)

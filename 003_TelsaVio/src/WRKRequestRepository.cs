@@ -434,7 +434,7 @@ namespace TelsaVio
                         {
                             DeleteWrkRequests(r.RefeNo);
                             DeleteWrkRequest(r.VT_EMPNBR.Value, r.VT_REASON, r.VT_HRS.Value, r.VT_FROM.Value, r.VT_TO.Value);
-                            r = _reqr.FindPositiveRequest(int.Parse(EmpNbr), Convert.ToDouble(r.VT_HRS), r.VT_REASON, r.VT_FROM, r.VT_TO);
+                            r = _reqr.FindPositiveRequest(r.VT_EMPNBR.Value, Convert.ToDouble(r.VT_HRS), r.VT_REASON, r.VT_FROM, r.VT_TO);
                             isdeleted = true;
                         }
 
