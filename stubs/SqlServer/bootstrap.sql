@@ -28,6 +28,9 @@ CREATE OPERATOR <> (LEFTARG = integer, RIGHTARG = citext, FUNCTION = tsql_ic_ne)
 
 -- string + string, datetime + days
 CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = textcat);
+-- varchar + varchar keeps the case-insensitive collation (ORDER BY / = on a concatenation)
+CREATE FUNCTION tsql_cicat(citext, citext) RETURNS citext LANGUAGE sql IMMUTABLE AS 'SELECT ($1::text || $2::text)::citext';
+CREATE OPERATOR + (LEFTARG = citext, RIGHTARG = citext, FUNCTION = tsql_cicat);
 CREATE FUNCTION tsql_ts_add(timestamp, integer) RETURNS timestamp LANGUAGE sql IMMUTABLE AS 'SELECT $1 + $2 * interval ''1 day''';
 CREATE FUNCTION tsql_ts_sub(timestamp, integer) RETURNS timestamp LANGUAGE sql IMMUTABLE AS 'SELECT $1 - $2 * interval ''1 day''';
 CREATE OPERATOR + (LEFTARG = timestamp, RIGHTARG = integer, FUNCTION = tsql_ts_add);
