@@ -99,8 +99,8 @@ namespace TelsaVio
         }
 
         public AttendanceRepository(string connection)
+            : this(new INFOHRDBDataContext(connection))
         {
-            _ctx = new INFOHRDBDataContext(connection);
         }
         
         public AttendanceRepository(bool readonlydb)
