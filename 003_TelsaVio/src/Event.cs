@@ -69,6 +69,7 @@ namespace TelsaVio
         public Event(INFOHRDBDataContext _ctx, string serial, string userid, string where, bool work, bool attendance)
             : base(_ctx)
         {
+            this._ctx = _ctx;
             this.Serial = serial;
             this.UserID = userid;
             if (work == false && attendance == false)
