@@ -103,7 +103,7 @@ namespace TelsaVio
         public int DeleteMachine(int id)
         {
             HR_MACHINE_NUM hp = GetById(id);
-            DeleteOnSubmit(hp);
+            DeleteOnSubmit(hp, false);
 
             if (Commit == true)
             {

@@ -204,7 +204,7 @@ namespace TelsaVio
         public int DeleteMachine(int id)
         {
             HR_ONCALL_HOUR h = GetById(id);
-            DeleteOnSubmit(h);
+            DeleteOnSubmit(h, false);
             if (this.Commit)
             {
                 SubmitChanges();

@@ -141,7 +141,7 @@ namespace TelsaVio
 
       //use one of the handy extension methods to get the primary keys of an entity
       //make sure each entity has one primary key, if it does not, this function will fail).
-      Expression<Func<T, bool>> predicate = Expression.Lambda<Func<T, bool>>(Expression.Equal(Expression.Property(typeParam, Extras.GetPrimaryKey(typeof(T))), Expression.Constant(id)), typeParam);
+      Expression<Func<T, bool>> predicate = Expression.Lambda<Func<T, bool>>(Expression.Equal(Expression.Property(typeParam, Extras.GetPrimaryKey(typeof(T))), Expression.Constant(Convert.ChangeType(id, Extras.GetPrimaryKey(typeof(T)).PropertyType))), typeParam);
 
       //evaluate immediatly, might want to return an IQueryable instead depending on use
       T item = GetAll().Where(predicate).SingleOrDefault();

@@ -45,7 +45,7 @@ Public Class HR_MACHINE_NUM
     ''' <summary>
     ''' Must hold a value before insert. The column is NOT NULL and holds at most 15 characters.
     ''' </summary>
-    <Column(Storage:="_MACHINE_NUM", DbType:="VarChar(15) NOT NULL", CanBeNull:=False)> _
+    <Column(Storage:="_MACHINE_NUM", DbType:="VarChar(15) NOT NULL", CanBeNull:=False, IsPrimaryKey:=True)> _
     Public Property MACHINE_NUM() As String
         Get
             Return Me._MACHINE_NUM
