@@ -78,11 +78,11 @@ namespace TelsaVio.Tests
         {
             int reqid = 880001;
             int id = AttData.Add(AttData.Att(8001, D, "A8VA", 8, "ESSAP", reqid), AttData.Att(8001, D.AddDays(1), "A8VA", 4),
-                AttData.Att(8001, D.AddDays(2), "A8SK", 8, "TSAP"));
+                AttData.Att(8001, D.AddDays(2), "A8SK", 8, "TSAP"), AttData.Att(8001, D.AddDays(2), "A8SK", 8, "TM"));
             using (var ctx = INFOHRDBDataContext.CreateContext())
             {
                 var ar = new AttendanceRepository(ctx);
-                Assert.Equal(3, ar.GetAttendance(8001, D, D.AddDays(2)).Count);
+                Assert.Equal(4, ar.GetAttendance(8001, D, D.AddDays(2)).Count);
                 Assert.Equal(2, ar.GetAttendance(8001, D, D.AddDays(2), "A8VA").Count);
                 Assert.Single(ar.GetAttendance(8001, D, D.AddDays(2), "A8VA", "4"));
                 Assert.Single(ar.GetAttendance(8001, D, "A8VA"));
@@ -102,10 +102,12 @@ namespace TelsaVio.Tests
                 Assert.Equal(id, ar.UpdateAttendance(upd));
                 Assert.Equal(6m, ar.GetAttendance(8001, D, "A8SK").Single().AD_HRS);
 
-                Assert.Equal(1, ar.DeleteOldESSorTSAttendance(8001, D, D.AddDays(2), "A8SK", "8"));
+                Assert.Equal(1, ar.DeleteOldESSorTSAttendance(8001, D, D.AddDays(2), "A8SK", "8"));    // not the time-clock row
                 Assert.Equal(1, ar.DeleteRequestAttendance(reqid));
-                ar.DeleteAttendance(ar.GetAttendance(8001, D, D.AddDays(2)).Single().AD_ATT_ID);
-                Assert.Empty(ar.GetAttendance(8001, D, D.AddDays(2)));
+                var left = ar.GetAttendance(8001, D, D.AddDays(2));
+                Assert.Equal(new[] { "TM", "TM" }, left.Select(a => a.AD_SOURCE));
+                ar.DeleteAttendance(left[0].AD_ATT_ID);
+                Assert.Single(ar.GetAttendance(8001, D, D.AddDays(2)));
             }
         }
 
