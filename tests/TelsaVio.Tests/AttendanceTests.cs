@@ -27,19 +27,6 @@ namespace TelsaVio.Tests
             using (var ctx = INFOHRDBDataContext.CreateContext()) ctx.ExecuteCommand(sql, args);
         }
 
-        /// <summary>
-        /// The site's mail settings as its requests read them: the test host is no hosted web site, so a
-        /// request's appSettings are not the site's; its mail keys (App.config) are put there.
-        /// </summary>
-        public static void MailSettings()
-        {
-            var web = System.Configuration.ConfigurationManager.AppSettings;
-            var site = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.None).AppSettings.Settings;
-            typeof(System.Collections.Specialized.NameObjectCollectionBase).GetProperty("IsReadOnly",
-                System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).SetValue(web, false);
-            foreach (var k in site.AllKeys.Where(k => k.StartsWith("Smtp") || k == "OverRideInfoHRSmtp")) web[k] = site[k].Value;
-        }
-
         public static void Employee(int emp, string surname, string prov = "", decimal vac = 0, DateTime? vacFrom = null, DateTime? vacTo = null) =>
             Sql("INSERT INTO HREMP (ED_COMPNO, ED_EMPNBR, ED_SURNAME, ED_FNAME, ED_PROV, ED_VAC, ED_PVAC, ED_EFDATE, ED_ETDATE, ED_SMOKER, ED_WITHSPOUSE) " +
                 "VALUES ('001', {0}, {1}, 'Ann', {2}, {3}, 0, {4}, {5}, 0, 0)", emp, surname, prov, vac,

@@ -99,7 +99,7 @@ namespace TelsaVio.Tests
 
     public class AttEntitlementTests
     {
-        public AttEntitlementTests() { Host.SignIn("att6", 8400); AttData.MailSettings(); }    // getHrsOutstanding reads VC
+        public AttEntitlementTests() { Host.SignIn("att6", 8400); }    // getHrsOutstanding reads VC
 
         static void Ent(int emp, string type, DateTime from, DateTime to, decimal entitle, decimal taken, decimal prev)
         {

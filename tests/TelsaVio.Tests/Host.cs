@@ -1,5 +1,8 @@
 using System;
+using System.Collections.Specialized;
+using System.Configuration;
 using System.IO;
+using System.Reflection;
 using System.Web;
 using System.Web.Hosting;
 using System.Web.SessionState;
@@ -22,11 +25,15 @@ namespace TelsaVio.Tests
         /// <summary>The stand-in's connection string: the site's appSettings value, decrypted as the site does.</summary>
         public static readonly string ConnectionString;
 
+        /// <summary>The site's appSettings (App.config), read before any request.</summary>
+        static readonly NameValueCollection Settings = new NameValueCollection(ConfigurationManager.AppSettings);
+
         static Host()
         {
             // LINQTOSQL, when set, points the tests at another stand-in instance.
             ConnectionString = Environment.GetEnvironmentVariable("LINQTOSQL")
-                ?? CYRETOR.Encryption.SymCrypt.Decrypt(System.Configuration.ConfigurationManager.AppSettings["LinqToSQL"], "YOUR_ENCRYPTION_KEY");
+                ?? CYRETOR.Encryption.SymCrypt.Decrypt(Settings["LinqToSQL"], "YOUR_ENCRYPTION_KEY");
+            Settings["LinqToSQL"] = CYRETOR.Encryption.SymCrypt.Encrypt(ConnectionString, "YOUR_ENCRYPTION_KEY");
             AppDomain.CurrentDomain.SetData(".appPath", Folder + Path.DirectorySeparatorChar);
             AppDomain.CurrentDomain.SetData(".appVPath", "/");
             AppDomain.CurrentDomain.SetData(".appId", "ESS");
@@ -41,6 +48,14 @@ namespace TelsaVio.Tests
             HttpContext.Current = ctx;
             SessionStateUtility.AddHttpSessionStateToContext(ctx, new HttpSessionStateContainer(Guid.NewGuid().ToString("N"),
                 new SessionStateItemCollection(), new HttpStaticObjectsCollection(), 20, true, HttpCookieMode.UseUri, SessionStateMode.InProc, false));
+            // This domain is not a hosted site: inside a request its configuration has no appSettings, so the
+            // site's are handed to it.
+            var requestSettings = ConfigurationManager.AppSettings;
+            if (requestSettings["LinqToSQL"] == null)
+            {
+                typeof(NameObjectCollectionBase).GetProperty("IsReadOnly", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(requestSettings, false);
+                requestSettings.Add(Settings);
+            }
             ctx.Application["LinqToSQL"] = ConnectionString;
             HttpRuntime.Cache["LinqToSQL"] = ConnectionString;
             ctx.Session["SerialNo"] = serial;

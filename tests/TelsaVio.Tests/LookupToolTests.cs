@@ -1,10 +1,7 @@
 using System;
-using System.Collections.Specialized;
-using System.Configuration;
 using System.Data;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Web;
 using BRADEZADataAccess;
 using Xunit;
@@ -16,13 +13,6 @@ namespace TelsaVio.Tests
         public LookupToolTests()
         {
             Host.SignIn("usradmin", 11000);
-            // The site's appSettings value (read by DBUtility(true, serial)) names the same database as the tests.
-            if (Environment.GetEnvironmentVariable("LINQTOSQL") != null)
-            {
-                var settings = ConfigurationManager.AppSettings;
-                typeof(NameObjectCollectionBase).GetProperty("IsReadOnly", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(settings, false);
-                settings["LinqToSQL"] = CYRETOR.Encryption.SymCrypt.Encrypt(Host.ConnectionString, "YOUR_ENCRYPTION_KEY");
-            }
         }
 
         static void Attendance(int empnbr, string reason, string day = "2024-03-04", decimal hrs = 7.5m, string source = "ESSAP")

@@ -96,9 +96,6 @@ namespace TelsaVio.Tests
     {
         readonly System.Web.HttpContext ctx = Host.SignIn("att9", 8800);
 
-        // before the test method is compiled: VC's settings are read when it is first used
-        public AttMailTests() { AttData.MailSettings(); }
-
         [Fact]
         public void MailServerSettingsComeFromTheSiteSettingsUnlessTheSessionUsesGmail()
         {

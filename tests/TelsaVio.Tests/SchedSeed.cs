@@ -53,7 +53,7 @@ namespace TelsaVio.Tests
 
                 // 3 hours of VAC already booked on Tuesday.
                 new WRKRequestRepository(ctx, "1", Emp.ToString(), Boss.ToString(), "sch", true)
-                    .AddWrkRequest(new HR_VACTIMEOFF_REQ_WRK { VT_EMPNBR = Emp, VT_DOR = Tue, VT_HRS = 3, VT_REASON = "VAC" });
+                    .AddWrkRequest(new HR_VACTIMEOFF_REQ_WRK { VT_EMPNBR = Emp, VT_REQID = 9000001, VT_DOR = Tue, VT_HRS = 3, VT_REASON = "VAC" });
                 var codes = new Repository<HRTABL>(ctx);
                 codes.InsertOnSubmit(new HRTABL { TB_NAME = "EDEM", TB_KEY = "S9W", TB_WORKSCHED = true });
                 codes.SubmitChanges();
