@@ -22,13 +22,8 @@ namespace TelsaVio.Tests
             }
         }
 
-        public static void Sql(string sql, params object[] args)
-        {
-            using (var ctx = INFOHRDBDataContext.CreateContext()) ctx.ExecuteCommand(sql, args);
-        }
-
         public static void Employee(int emp, string surname, string prov = "", decimal vac = 0, DateTime? vacFrom = null, DateTime? vacTo = null) =>
-            Sql("INSERT INTO HREMP (ED_COMPNO, ED_EMPNBR, ED_SURNAME, ED_FNAME, ED_PROV, ED_VAC, ED_PVAC, ED_EFDATE, ED_ETDATE, ED_SMOKER, ED_WITHSPOUSE) " +
+            Host.Sql("INSERT INTO HREMP (ED_COMPNO, ED_EMPNBR, ED_SURNAME, ED_FNAME, ED_PROV, ED_VAC, ED_PVAC, ED_EFDATE, ED_ETDATE, ED_SMOKER, ED_WITHSPOUSE) " +
                 "VALUES ('001', {0}, {1}, 'Ann', {2}, {3}, 0, {4}, {5}, 0, 0)", emp, surname, prov, vac,
                 vacFrom ?? new DateTime(2088, 1, 1), vacTo ?? new DateTime(2088, 12, 31));
     }

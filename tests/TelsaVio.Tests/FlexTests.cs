@@ -112,7 +112,7 @@ namespace TelsaVio.Tests
         {
             DateTime f = new DateTime(2088, 1, 1), t = new DateTime(2088, 12, 31);
             AttData.Employee(8400, "Vale", vac: 80, vacFrom: f, vacTo: t);
-            AttData.Sql("UPDATE HREMP SET ED_PVAC = 8 WHERE ED_EMPNBR = 8400");
+            Host.Sql("UPDATE HREMP SET ED_PVAC = 8 WHERE ED_EMPNBR = 8400");
             AttData.Add(AttData.Att(8400, f.AddDays(10), "VAC", 16), AttData.Att(8400, t, "VAC", 8), AttData.Att(8400, t.AddDays(1), "VAC", 8),
                 AttData.Att(8400, f, "OT15", 10), AttData.Att(8400, f, "OT20", 2), AttData.Att(8400, f, "CT", 4));
             Assert.Equal("64|2088-01-01|2088-12-31", EntitlementBalance.getVacOutstanding("8400"));

@@ -41,6 +41,12 @@ namespace TelsaVio.Tests
             AppDomain.CurrentDomain.SetData(".hostingInstallDir", Path.GetDirectoryName(typeof(object).Assembly.Location));
         }
 
+        /// <summary>A data context of the test's own on the stand-in.</summary>
+        public static INFOHRDBDataContext Ctx() { return new INFOHRDBDataContext(ConnectionString); }
+
+        /// <summary>A statement of the test's own, its values as {0}… parameters.</summary>
+        public static int Sql(string q, params object[] a) { using (var c = Ctx()) return c.ExecuteCommand(q, a); }
+
         /// <summary>A request of the signed-in user, with the session values the site sets at login.</summary>
         public static HttpContext SignIn(string userid, int empnbr, string serial = "00000000001", int? shownEmpnbr = null)
         {

@@ -12,32 +12,32 @@ namespace TelsaVio.Tests
 
         static void Code(string table, string key, string desc, bool? usr3 = null)
         {
-            UserData.Sql("DELETE FROM HRTABL WHERE TB_NAME = {0} AND TB_KEY = {1}", table, key);
-            using (var ctx = UserData.Ctx())
+            Host.Sql("DELETE FROM HRTABL WHERE TB_NAME = {0} AND TB_KEY = {1}", table, key);
+            using (var ctx = Host.Ctx())
                 new MasterTRepository(ctx) { Commit = true }.AddReason(new HRTABL { TB_NAME = table, TB_KEY = key, TB_DESC = desc, TB_USR3 = usr3 });
         }
 
         static void JobCode(string code, string desc)
         {
-            UserData.Sql("DELETE FROM HRJOB WHERE JB_CODE = {0}", code);
-            UserData.Sql("INSERT INTO HRJOB (JB_CODE, JB_DESCR) VALUES ({0}, {1})", code, desc);
+            Host.Sql("DELETE FROM HRJOB WHERE JB_CODE = {0}", code);
+            Host.Sql("INSERT INTO HRJOB (JB_CODE, JB_DESCR) VALUES ({0}, {1})", code, desc);
         }
 
         static HR_JOB_HISTORY Job(int empnbr, string code, string start, bool current = true, string control = "NO", int? ra1 = null, int? ra2 = null, int? ra3 = null, int? ra4 = null)
         {
             var j = new HR_JOB_HISTORY { JH_EMPNBR = empnbr, JH_JOB = code, JH_SDATE = DateTime.Parse(start), JH_CURRENT = current, JH_POSITION_CONTROL = control,
                 JH_REPTAU = ra1, JH_REPTAU2 = ra2, JH_REPTAU3 = ra3, JH_REPTAU4 = ra4 };
-            using (var ctx = UserData.Ctx()) new JobRepository(ctx).AddJob(j);
+            using (var ctx = Host.Ctx()) new JobRepository(ctx).AddJob(j);
             return j;
         }
 
         [Fact]
         public void AnEmployeesProfileIsReadAndDressedForThePage()
         {
-            UserData.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR = 11100");
-            UserData.Sql("DELETE FROM HRPASDEP WHERE PD_USERID = 'usrprof'");
-            UserData.Sql("DELETE FROM HRDEPT WHERE DF_NBR = 'U14'");
-            UserData.Sql("INSERT INTO HRDEPT (DF_NBR, DF_NAME) VALUES ('U14', 'HUMAN RESOURCES')");
+            Host.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR = 11100");
+            Host.Sql("DELETE FROM HRPASDEP WHERE PD_USERID = 'usrprof'");
+            Host.Sql("DELETE FROM HRDEPT WHERE DF_NBR = 'U14'");
+            Host.Sql("INSERT INTO HRDEPT (DF_NBR, DF_NAME) VALUES ('U14', 'HUMAN RESOURCES')");
             Code("LOCN", "U1TO", "TORONTO WEST");
             JobCode("U1CLK", "SENIOR CLERK");
             Job(11100, "U1CLK", "2020-01-01");
@@ -51,7 +51,7 @@ namespace TelsaVio.Tests
             UserData.Email("usrprof", "new@u11.test");
             UserData.DeptSecurity("usrprof", "U14");
 
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new EmployeeRepository(ctx);
                 Assert.Equal("Profile", repo.GetEmployee("1", "usrprof", 11100).ED_SURNAME);
@@ -72,7 +72,7 @@ namespace TelsaVio.Tests
                 Assert.Equal("(416) 555 - 0100 x12", d.ED_BUSNBR);
                 Assert.False(repo.GetEmployeeBetterDetails(11100, "usrnobody").IsMyEmployee);
             }
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 Assert.Equal("Profile", new EmployeeUtil(ctx).GetEmployeeById(11100).ED_SURNAME);
                 Assert.Null(new EmployeeUtil(ctx).GetEmployeeById(11199));
@@ -90,20 +90,20 @@ namespace TelsaVio.Tests
         {
             Code("EDEM", "U1FT", "FULL TIME", false);
             Code("EDEM", "U1LA", "LEAVE", true);
-            UserData.Sql("DELETE FROM HRPASDEP WHERE PD_USERID = 'usrlists'");
-            UserData.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11130 AND 11139");
-            UserData.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR BETWEEN 11130 AND 11139");
+            Host.Sql("DELETE FROM HRPASDEP WHERE PD_USERID = 'usrlists'");
+            Host.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11130 AND 11139");
+            Host.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR BETWEEN 11130 AND 11139");
             UserData.Emp(11130, "Bravo", dept: "U15", emp: "U1FT");
             UserData.Emp(11131, "Alpha", dept: "U15", emp: "U1LA");
             UserData.Emp(11132, "Charlie", dept: "U16");
             UserData.User("usrlists", 11130);
             UserData.DeptSecurity("usrlists", "U15");
             foreach (var r in new[] { "FX1", "FX2", "VAC" })
-                UserData.Sql("INSERT INTO HR_ATTENDANCE (AD_EMPNBR, AD_REASON, AD_INCID, AD_SEN, AD_INDICATOR, AD_FMLA) VALUES ({0}, {1}, 0, 0, 0, 0)", r == "VAC" ? 11132 : 11130, r);
+                Host.Sql("INSERT INTO HR_ATTENDANCE (AD_EMPNBR, AD_REASON, AD_INCID, AD_SEN, AD_INDICATOR, AD_FMLA) VALUES ({0}, {1}, 0, 0, 0, 0)", r == "VAC" ? 11132 : 11130, r);
             JobCode("U1MGR", "STORE MANAGER");
             Job(11131, "U1MGR", "2021-05-01");
 
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new EmployeeRepository(ctx);
                 Assert.Equal(new[] { 11131, 11130, 11132 }, repo.GetEmployees("1", "usrlists", "ED_EMPNBR BETWEEN 11130 AND 11139").Select(e => e.ED_EMPNBR));
@@ -126,7 +126,7 @@ namespace TelsaVio.Tests
                 repo.UpdateEmployee(up);
                 repo.DeleteEmployee(11131);
             }
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new EmployeeRepository(ctx);
                 Assert.Equal("Delta", repo.GetEmployeeById(11132).ED_SURNAME);
@@ -137,13 +137,13 @@ namespace TelsaVio.Tests
         [Fact]
         public void EmailAddressesAndSupervisorsComeFromTheAccounts()
         {
-            UserData.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR BETWEEN 11120 AND 11129");
+            Host.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR BETWEEN 11120 AND 11129");
             UserData.Emp(11120, "Boss", email: "screen@u11.test");
             UserData.User("usrem1", 11120, "Zed Boss");
             UserData.User("usrem2", 11121, "Amy Lead");
             UserData.User("usrem3", 11122);
             UserData.User("usrem4", 11124);
-            UserData.Sql("UPDATE HR_SECURE_BASIC SET LDATE = {0} WHERE USERID = 'usrem4'", DateTime.Now.AddDays(-1));
+            Host.Sql("UPDATE HR_SECURE_BASIC SET LDATE = {0} WHERE USERID = 'usrem4'", DateTime.Now.AddDays(-1));
             UserData.User("usrem5", 11124);
             UserData.Email("usrem1", "Em1@U11.test", super: true);
             UserData.Email("usrem2", "em2@u11.test");
@@ -152,7 +152,7 @@ namespace TelsaVio.Tests
             Job(11123, "U1CLK", "2020-01-01", ra1: 11120, ra2: 11121);
             Job(11123, "U1CLK", "2019-01-01", current: false, ra1: 11122);
 
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new EmailRepository(ctx, "1", "usradmin", "11000", "11000");
                 Assert.Equal("em1@u11.test", repo.GetEmailByUser("usrem1"));
@@ -180,14 +180,14 @@ namespace TelsaVio.Tests
                 e2.EM_IS_SUPER = true;
                 repo.UpdateEmail(e2);
             }
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
                 Assert.True(new EmployeeUtil(ctx).IsSupervisor("usrem2"));
         }
 
         [Fact]
         public void PositionsGiveTheDefaultJobAndReportingAuthorities()
         {
-            UserData.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR BETWEEN 11110 AND 11119");
+            Host.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR BETWEEN 11110 AND 11119");
             JobCode("U1A", "FIRST JOB");
             JobCode("U1B", "SECOND JOB");
             Job(11110, "U1A", "2020-01-01", control: "YES", ra1: 11111, ra2: 11112, ra4: 11114);
@@ -195,7 +195,7 @@ namespace TelsaVio.Tests
             var old = Job(11110, "U1B", "2023-01-01", current: false);
             Job(11111, "U1B", "2022-01-01", ra1: 11118);
 
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new JobRepository(ctx, "1", "11110", "11000", "usradmin", true);
                 Assert.Equal(2, repo.GetCurrentJobs().Count);

@@ -14,10 +14,10 @@ namespace TelsaVio.Tests
         [Fact]
         public void CodeTablesHoldTheReasons()
         {
-            UserData.Sql("DELETE FROM HRTABL WHERE TB_KEY LIKE {0}", "U1R%");
+            Host.Sql("DELETE FROM HRTABL WHERE TB_KEY LIKE {0}", "U1R%");
             MasterTRepository.AddAttReason("U1RSICK", "U1 SICK DAY", "usradmin", true);
             MasterTRepository.AddAttReason("U1RSICK", "U1 OTHER", "usradmin");
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new MasterTRepository(ctx, "1", "11000", "11000", "usradmin", false);
                 var sick = repo.GetReason("U1RSICK", "ADRE");
@@ -27,9 +27,9 @@ namespace TelsaVio.Tests
                 Assert.Null(repo.GetReason("U1RSICK", "U1TB"));
                 repo.AddReason(new HRTABL { TB_NAME = "U1TB", TB_KEY = "U1RB", TB_DESC = "U1 B" });
                 repo.AddReason(new HRTABL { TB_NAME = "U1TB", TB_KEY = "U1RA", TB_DESC = "U1 A" });
-                Assert.Empty(new Util(UserData.Ctx()).GetTable("U1TB"));
+                Assert.Empty(new Util(Host.Ctx()).GetTable("U1TB"));
                 repo.SubmitChanges();
-                Assert.Equal(new[] { "U1RA", "U1RB" }, new Util(UserData.Ctx()).GetTable("U1TB").Select(t => t.TB_KEY).OrderBy(k => k));
+                Assert.Equal(new[] { "U1RA", "U1RB" }, new Util(Host.Ctx()).GetTable("U1TB").Select(t => t.TB_KEY).OrderBy(k => k));
                 Assert.Equal(new[] { "U1 A", "U1 B", "U1 SICK DAY" }, repo.GetReasons().Where(t => t.TB_KEY.StartsWith("U1R")).Select(t => t.TB_DESC));
                 Assert.Contains(repo.GetAttendanceReasons(), t => t.TB_KEY == "U1RSICK");
                 Assert.DoesNotContain(repo.GetAttendanceReasons(), t => t.TB_KEY == "U1RA");
@@ -42,13 +42,13 @@ namespace TelsaVio.Tests
                 b.TB_DESC = "U1 BEE";
                 repo.UpdateMachine(b);
                 repo.DeleteReason("U1RA", "U1TB");
-                Assert.Equal(2, new Util(UserData.Ctx()).GetTable("U1TB").Count);
+                Assert.Equal(2, new Util(Host.Ctx()).GetTable("U1TB").Count);
                 repo.Commit = true;
                 repo.UpdateMachine(b);
                 repo.DeleteReason("U1RSICK", "ADRE");
             }
-            Assert.Equal(new[] { "U1 BEE" }, new Util(UserData.Ctx()).GetTable("U1TB").Select(t => t.TB_DESC));
-            Assert.False(new MasterTRepository(UserData.Ctx()).IsAttendanceReason("U1RSICK"));
+            Assert.Equal(new[] { "U1 BEE" }, new Util(Host.Ctx()).GetTable("U1TB").Select(t => t.TB_DESC));
+            Assert.False(new MasterTRepository(Host.Ctx()).IsAttendanceReason("U1RSICK"));
             Assert.Null(new HRTABL { TB_NAME = "U1TB", TB_KEY = "NONE" }.ReasonDescription);
         }
 
@@ -62,16 +62,16 @@ namespace TelsaVio.Tests
         [Fact]
         public void FollowUpsShowWhatTheUserMayReadAndWhatIsDue()
         {
-            UserData.Sql("DELETE FROM HR_FOLLOW_UP WHERE EF_EMPNBR BETWEEN 11140 AND 11149");
-            UserData.Sql("DELETE FROM HR_SECURE_FOLLOW_UP WHERE USERID = 'usrfup'");
+            Host.Sql("DELETE FROM HR_FOLLOW_UP WHERE EF_EMPNBR BETWEEN 11140 AND 11149");
+            Host.Sql("DELETE FROM HR_SECURE_FOLLOW_UP WHERE USERID = 'usrfup'");
             foreach (var c in new[] { "UF1,1,1", "UF2,1,0", "UF3,0,1" })
             {
                 var p = c.Split(',');
-                UserData.Sql("INSERT INTO HR_SECURE_FOLLOW_UP (USERID, CODENAME, ACCESSABLE, MAINTAINABLE) VALUES ('usrfup', {0}, {1}, {2})", p[0], p[1] == "1", p[2] == "1");
+                Host.Sql("INSERT INTO HR_SECURE_FOLLOW_UP (USERID, CODENAME, ACCESSABLE, MAINTAINABLE) VALUES ('usrfup', {0}, {1}, {2})", p[0], p[1] == "1", p[2] == "1");
             }
             UserData.Emp(11140, "Folk", dept: "U17");
             UserData.Emp(11141, "Able", dept: "U17");
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new FollowUPRepository(ctx);
                 var soon = FollowUp(repo, 11140, "UF1", 2);
@@ -110,13 +110,13 @@ namespace TelsaVio.Tests
         [Fact]
         public void UserSettingsAreAddedThenUpdatedInPlace()
         {
-            UserData.Sql("DELETE FROM HR_SETTINGS WHERE HS_USER = 'usrset'");
+            Host.Sql("DELETE FROM HR_SETTINGS WHERE HS_USER = 'usrset'");
             Assert.Null(SettingsRepository.GetUserSetting("usrset", "Grid"));
             SettingsRepository.AddSetting("usrset", "Grid", "10");
             SettingsRepository.AddSetting("usrset", "Grid", "25");
             SettingsRepository.AddSetting("usrset", "Theme", "dark");
             Assert.Equal("25", SettingsRepository.GetUserSetting("usrset", "Grid"));
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new SettingsRepository(ctx, "1", "usrset", "11000", "11000");
                 Assert.Equal(2, repo.GetSettingsByUser("usrset").Count);
@@ -135,7 +135,7 @@ namespace TelsaVio.Tests
         [Fact]
         public void TheCompanyNameIsTheFirstCompanyRowsAndIsCached()
         {
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 // other tests share the company table: all of this is rolled back
                 ctx.Connection.Open();
@@ -162,10 +162,10 @@ namespace TelsaVio.Tests
         [Fact]
         public void PhotosAreFoundByEmployeeAndByUser()
         {
-            UserData.Sql("DELETE FROM HR_PHOTO WHERE PT_EMPNBR BETWEEN 11160 AND 11169");
+            Host.Sql("DELETE FROM HR_PHOTO WHERE PT_EMPNBR BETWEEN 11160 AND 11169");
             UserData.User("usrphoto", 11160);
             UserData.User("usrnopic", 11161);
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new PhotoRespository(ctx);
                 var p = new HR_PHOTO { PT_EMPNBR = 11160, PT_PHOTO = new Binary(new byte[] { 1, 2, 255 }) };
@@ -184,17 +184,17 @@ namespace TelsaVio.Tests
 
                 p.PT_PHOTO = new Binary(new byte[] { 9 });
                 repo.UpdatePhoto(p);
-                Assert.Equal(new byte[] { 9 }, new PhotoRespository(UserData.Ctx()).GetPhoto("1", "usrphoto", 11160));
+                Assert.Equal(new byte[] { 9 }, new PhotoRespository(Host.Ctx()).GetPhoto("1", "usrphoto", 11160));
                 repo.DeletePhoto(p.PT_ID);
-                Assert.Null(new PhotoRespository(UserData.Ctx()).GetPhoto("1", "usrphoto", 11160));
+                Assert.Null(new PhotoRespository(Host.Ctx()).GetPhoto("1", "usrphoto", 11160));
             }
         }
 
         [Fact]
         public void StoredMessagesAreFoundBySenderEmployeeAndReference()
         {
-            UserData.Sql("DELETE FROM HR_MESSAGE WHERE EM_EMPNBR BETWEEN 11170 AND 11179 OR EM_LUSER = 'usrmsg'");
-            using (var ctx = UserData.Ctx())
+            Host.Sql("DELETE FROM HR_MESSAGE WHERE EM_EMPNBR BETWEEN 11170 AND 11179 OR EM_LUSER = 'usrmsg'");
+            using (var ctx = Host.Ctx())
             {
                 var repo = new MessageRepository(ctx, "1", "usrmsg", "11170", "11000");
                 var m = new HR_MESSAGE { EM_FROM = "a@u11.test", EM_TO_ADDRESS_LIST = "b@u11.test", EM_EMPNBR = 11170, EM_SUPEREMPNBR = 11171, EM_SOURCE = "REQ",
@@ -212,7 +212,7 @@ namespace TelsaVio.Tests
 
                 m.EM_SUBJECT = "Changed";
                 repo.UpdateMessage(m);
-                Assert.Equal("Changed", new MessageRepository(UserData.Ctx()).GetMessageByRefeNo(1117001).Single(x => x.EM_ID == m.EM_ID).EM_SUBJECT);
+                Assert.Equal("Changed", new MessageRepository(Host.Ctx()).GetMessageByRefeNo(1117001).Single(x => x.EM_ID == m.EM_ID).EM_SUBJECT);
                 repo.DeleteMessage(m.EM_ID);
                 Assert.Single(repo.GetMessageByRefeNo(1117001));
             }

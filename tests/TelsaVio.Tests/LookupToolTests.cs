@@ -17,23 +17,23 @@ namespace TelsaVio.Tests
 
         static void Attendance(int empnbr, string reason, string day = "2024-03-04", decimal hrs = 7.5m, string source = "ESSAP")
         {
-            UserData.Sql("INSERT INTO HR_ATTENDANCE (AD_EMPNBR, AD_DOA, AD_REASON, AD_HRS, AD_SOURCE, AD_INCID, AD_SEN, AD_INDICATOR, AD_FMLA) VALUES ({0}, {1}, {2}, {3}, {4}, 0, 0, 0, 0)",
+            Host.Sql("INSERT INTO HR_ATTENDANCE (AD_EMPNBR, AD_DOA, AD_REASON, AD_HRS, AD_SOURCE, AD_INCID, AD_SEN, AD_INDICATOR, AD_FMLA) VALUES ({0}, {1}, {2}, {3}, {4}, 0, 0, 0, 0)",
                 empnbr, DateTime.Parse(day), reason, hrs, source);
         }
 
         static void Request(int empnbr, string name, string reason, string from, string to, string status, int reqid, bool deleted = false)
         {
-            UserData.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_EMPNAME, VT_REASON, VT_FROM, VT_TO, VT_HRS, VT_APPROVED, VT_REQID, VT_DELFLAG) VALUES ({0}, {1}, {2}, {3}, {4}, 15, {5}, {6}, {7})",
+            Host.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_EMPNAME, VT_REASON, VT_FROM, VT_TO, VT_HRS, VT_APPROVED, VT_REQID, VT_DELFLAG) VALUES ({0}, {1}, {2}, {3}, {4}, 15, {5}, {6}, {7})",
                 empnbr, name, reason, DateTime.Parse(from), DateTime.Parse(to), status, reqid, deleted);
         }
 
         [Fact]
         public void TheTeamsTimeOffJoinsAttendanceAndOpenRequests()
         {
-            UserData.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11150 AND 11154");
-            UserData.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11150 AND 11154");
-            UserData.Sql("DELETE FROM HRTABL WHERE TB_NAME = 'ADRE' AND TB_KEY = 'U1VAC'");
-            UserData.Sql("INSERT INTO HRTABL (TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN) VALUES ('ADRE', 'U1VAC', 'VACATION DAY', 0, 0)");
+            Host.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11150 AND 11154");
+            Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11150 AND 11154");
+            Host.Sql("DELETE FROM HRTABL WHERE TB_NAME = 'ADRE' AND TB_KEY = 'U1VAC'");
+            Host.Sql("INSERT INTO HRTABL (TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN) VALUES ('ADRE', 'U1VAC', 'VACATION DAY', 0, 0)");
             UserData.Emp(11150, "SMITH");
             UserData.Emp(11151, "jones", emp: "LOA");
             Attendance(11150, "U1VAC");
@@ -44,7 +44,7 @@ namespace TelsaVio.Tests
             Request(11150, "SMITH, ANN", "U1VAC", "2024-03-13", "2024-03-13", "SUBMITTED", 1115003, deleted: true);
             HttpContext.Current.Session["glbSeleEMP"] = "ED_EMPNBR BETWEEN 11150 AND 11154";
 
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var ess = new ESSUtil(ctx, "1");
                 var rows = ess.GetOtherTimeOff("2024-03-01", "2024-03-31");
@@ -65,13 +65,13 @@ namespace TelsaVio.Tests
         [Fact]
         public void ReasonsTheUserMayNotSeeAreNamed()
         {
-            UserData.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11155 AND 11159");
-            UserData.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11155 AND 11159");
-            UserData.Sql("DELETE FROM HR_SECURE_ATTENDANCE WHERE USERID = 'usrwont'");
-            UserData.Sql("DELETE FROM HRATT_MATRIX WHERE AM_REASON LIKE 'U1%'");
+            Host.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11155 AND 11159");
+            Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11155 AND 11159");
+            Host.Sql("DELETE FROM HR_SECURE_ATTENDANCE WHERE USERID = 'usrwont'");
+            Host.Sql("DELETE FROM HRATT_MATRIX WHERE AM_REASON LIKE 'U1%'");
             UserData.Emp(11155, "Wont", with: e => e.ED_PT = "U1P");
             UserData.Emp(11156, "Wont");
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var access = new AttendanceSecurityRepository(ctx);
                 access.AddAttendanceReason(new HR_SECURE_ATTENDANCE { USERID = "usrwont", CODENAME = "U1VAC", ACCESSABLE = true });
@@ -82,9 +82,9 @@ namespace TelsaVio.Tests
             Request(11156, "WONT", "U1DEL", "2024-03-11", "2024-03-11", "SUBMITTED", 1115503, deleted: true);
             Attendance(11155, "U1VAC");
             Attendance(11156, "U1PER");
-            UserData.Sql("INSERT INTO HRATT_MATRIX (AM_REASON, AM_PT) VALUES ('U1VAC', 'X,U1P'), ('U1PER', 'U1PX')");
+            Host.Sql("INSERT INTO HRATT_MATRIX (AM_REASON, AM_PT) VALUES ('U1VAC', 'X,U1P'), ('U1PER', 'U1PX')");
 
-            var ess = new ESSUtil(UserData.Ctx(), "1");
+            var ess = new ESSUtil(Host.Ctx(), "1");
             const string sec = "ED_EMPNBR BETWEEN 11155 AND 11159";
             Assert.Equal("Calendar wont show: U1SCK, for usrwont and employee number 11155. These reasons exist in request table.<br> "
                 + "Calendar wont show: U1PER, for usrwont and employee number 11155. These reasons exist in attendance table.<br> ",
@@ -131,7 +131,7 @@ namespace TelsaVio.Tests
         {
             foreach (var u in new[] { "usrsortb|Bea", "usrsorta|Cal", "usrsortc|Abe" })
                 UserData.User(u.Split('|')[0], null, u.Split('|')[1]);
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var users = new UsersRepository(ctx).GetAll().Where(u => u.USERID.StartsWith("usrsort"));
                 Assert.Equal(new[] { "Cal", "Bea", "Abe" }, users.OrderBySQLSyntax("USERNAME DESC").Select(u => u.USERNAME));

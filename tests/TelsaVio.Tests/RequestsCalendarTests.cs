@@ -41,7 +41,7 @@ namespace TelsaVio.Tests
         public void EventsFromRequestsShowTheTeamsActiveRequests()
         {
             var ids = Team();
-            using (var ev = new Event(Ctx(), Serial, "req7000", "VT_FROM BETWEEN " + July, false, false))
+            using (var ev = new Event(Host.Ctx(), Serial, "req7000", "VT_FROM BETWEEN " + July, false, false))
             {
                 var e = ev.AllEvents.OrderBy(x => x.EventID).ToList();
                 Assert.Equal(ids.Take(2), e.Select(x => x.EventID));
@@ -54,7 +54,7 @@ namespace TelsaVio.Tests
                 Assert.Contains("url: 'javascript:ShowDetails2(", json);
                 Assert.EndsWith("}", json);
             }
-            using (var ev = new Event(Ctx(), Serial, "req7000", "VT_APPROVED = 'APPROVED' AND VT_FROM BETWEEN " + July, false, false))
+            using (var ev = new Event(Host.Ctx(), Serial, "req7000", "VT_APPROVED = 'APPROVED' AND VT_FROM BETWEEN " + July, false, false))
                 Assert.Equal(new[] { ids[1] }, ev.AllEvents.Select(x => x.EventID));
         }
 
@@ -62,7 +62,7 @@ namespace TelsaVio.Tests
         public void EventsFromTheWorkTableShowEachDayAtItsHours()
         {
             var ids = Team();
-            using (var ev = new Event(Ctx(), Serial, "req7000", "VT_DOR BETWEEN " + July, true, false))
+            using (var ev = new Event(Host.Ctx(), Serial, "req7000", "VT_DOR BETWEEN " + July, true, false))
             {
                 var e = ev.AllEvents.OrderBy(x => x.Start).ToList();
                 Assert.Equal(new[] { Wed.AddHours(8), Thu.AddHours(8), Fri.AddHours(8) }, e.Select(x => x.Start));
@@ -75,13 +75,13 @@ namespace TelsaVio.Tests
         public void EventsFromAttendanceShowTheDaysTakenAsApproved()
         {
             Team();
-            using (var a = new AttendanceRepository(Ctx()))
+            using (var a = new AttendanceRepository(Host.Ctx()))
             {
                 a.AddAttendance(new HR_ATTENDANCE { AD_COMPNO = "001", AD_EMPNBR = 7061, AD_DOA = Thu, AD_REASON = "RQSICK", AD_HRS = 4, AD_SOURCE = "TS", AD_FTIME = "08:00 AM", AD_TTIME = "12:00 PM" });
                 a.AddAttendance(new HR_ATTENDANCE { AD_COMPNO = "001", AD_EMPNBR = 7061, AD_DOA = Fri, AD_REASON = "RQSICK", AD_HRS = 8, AD_SOURCE = "TS" });
                 a.AddAttendance(new HR_ATTENDANCE { AD_COMPNO = "001", AD_EMPNBR = 7061, AD_DOA = Fri, AD_REASON = "RQSICK", AD_HRS = -8, AD_SOURCE = "TS" });
             }
-            using (var ev = new Event(Ctx(), Serial, "req7000", "AD_DOA BETWEEN " + July, false, true))
+            using (var ev = new Event(Host.Ctx(), Serial, "req7000", "AD_DOA BETWEEN " + July, false, true))
             {
                 var e = ev.AllEvents.Single();
                 Assert.Equal(new object[] { Thu.AddHours(8), false, "Attendance", "APPROVED", "Other, Ann Sick leave ", 4.0 },
@@ -95,7 +95,7 @@ namespace TelsaVio.Tests
             var ids = Team();
             var ctx = Host.SignIn("req7060", 7060);
             ctx.Session["EBased"] = "1";
-            using (var ev = new Event(Ctx(), Serial, "req7060", "VT_FROM BETWEEN " + July, false, false))
+            using (var ev = new Event(Host.Ctx(), Serial, "req7060", "VT_FROM BETWEEN " + July, false, false))
                 Assert.Equal(new[] { ids[0] }, ev.AllEvents.Select(x => x.EventID));
         }
 
@@ -104,13 +104,13 @@ namespace TelsaVio.Tests
         {
             Employee(7062);
             int id = Submit(New(7062, Wed, Thu)), other = Submit(New(7062, Fri, Fri));
-            using (var audit = new ReqAuditRepository(Ctx(), Serial, "req7000", "7062", "7000"))
+            using (var audit = new ReqAuditRepository(Host.Ctx(), Serial, "req7000", "7062", "7000"))
             {
                 foreach (var step in new[] { "SUBMITTED", "Approved" })
                     Assert.Equal(1, audit.AddReqAudit(new HR_REQAUDIT { RT_COMP = "001", RT_REQID = id, RT_EMPNBR = 7062, RT_REASON = "VAC", RT_FROM = Wed, RT_TO = Thu, RT_HRS = 8, RT_TRSTYPE = step, RT_LDATE = DateTime.Today, RT_LUSER = "req7000" }));
                 audit.AddReqAudit(new HR_REQAUDIT { RT_REQID = other, RT_TRSTYPE = "APPROVED" });
             }
-            using (var audit = new ReqAuditRepository(Ctx(), Serial, "req7000", "7062", "7000"))
+            using (var audit = new ReqAuditRepository(Host.Ctx(), Serial, "req7000", "7062", "7000"))
             {
                 Assert.Equal(new[] { "SUBMITTED", "Approved" }, audit.GetAuditByRequestID(id).OrderBy(a => a.RT_ID).Select(a => a.RT_TRSTYPE));
                 Assert.Equal(1, audit.CheckStatus("APPROVED", id));
@@ -127,12 +127,12 @@ namespace TelsaVio.Tests
             int id = Submit(New(7063, Wed, Thu));
             Approve(id, 7000);
             var r = Get(id);
-            using (var cal = new CalendarRequestRepository(Ctx(), Serial, "req7000", "7063", "7000"))
+            using (var cal = new CalendarRequestRepository(Host.Ctx(), Serial, "req7000", "7063", "7000"))
             {
                 cal.AddCalenderRequest(new HR_CALREQTRACKING { CR_EMPNBR = 7063, CR_REQID = id, CR_FROMDATE = Wed, CR_TODATE = Thu, CR_CALTYPE = "REQUEST", CR_LASTCALSENT = DateTime.Now.AddDays(-1) });
                 Assert.Equal(1, cal.AddCalenderRequest(r, "APPROVED", Mail(7000), "req7000", "cc@req7.test", 1));
             }
-            using (var cal = new CalendarRequestRepository(Ctx(), Serial, "req7000", "7063", "7000"))
+            using (var cal = new CalendarRequestRepository(Host.Ctx(), Serial, "req7000", "7063", "7000"))
             {
                 var c = cal.GetLastCalendarRequestID(id);
                 Assert.Equal(new object[] { "APPROVED", "cc@req7.test", 1, 2, 16m, true, Mail(7000), 7000 },

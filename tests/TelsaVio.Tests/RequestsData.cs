@@ -14,10 +14,6 @@ namespace TelsaVio.Tests
         public static readonly DateTime Holiday = new DateTime(2031, 7, 1);
         public static readonly DateTime Monday = new DateTime(2031, 6, 30);
 
-        public static INFOHRDBDataContext Ctx() { return new INFOHRDBDataContext(Host.ConnectionString); }
-
-        public static int Sql(string q, params object[] a) { using (var c = Ctx()) return c.ExecuteCommand(q, a); }
-
         public static string Mail(int empnbr) { return "e" + empnbr + "@req7.test"; }
 
         static bool seeded;
@@ -27,11 +23,11 @@ namespace TelsaVio.Tests
         {
             if (seeded) return;
             seeded = true;
-            Sql("DELETE FROM HR_HOLIDAY WHERE HL_STATE = 'RQ'");
-            using (var ctx = Ctx())
+            Host.Sql("DELETE FROM HR_HOLIDAY WHERE HL_STATE = 'RQ'");
+            using (var ctx = Host.Ctx())
                 new HolidayRepository(ctx, Serial, "7000", "7000", "req7000", true).AddHoliday(new HR_HOLIDAY { HL_COMPO = "001", HL_DATE = Holiday, HL_NAME = "Req day", HL_STATE = "RQ" });
-            Sql("DELETE FROM HRTABL WHERE TB_NAME = 'ADRE' AND TB_KEY IN ('RQLATE', 'RQSICK')");
-            using (var ctx = Ctx())
+            Host.Sql("DELETE FROM HRTABL WHERE TB_NAME = 'ADRE' AND TB_KEY IN ('RQLATE', 'RQSICK')");
+            using (var ctx = Host.Ctx())
             {
                 var mt = new MasterTRepository(ctx, Serial, "7000", "7000", "req7000", true);
                 mt.AddReason(new HRTABL { TB_COMPNO = "001", TB_NAME = "ADRE", TB_KEY = "RQLATE", TB_DESC = "Late leave", TB_USR1 = "10" });
@@ -46,12 +42,12 @@ namespace TelsaVio.Tests
         {
             Seed();
             foreach (var t in new[] { "HR_VACTIMEOFF_REQ", "HR_VACTIMEOFF_REQ_WRK" })
-                Sql("DELETE FROM " + t + " WHERE VT_EMPNBR = {0}", empnbr);
-            Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR = {0}", empnbr);
-            Sql("DELETE FROM HREMP WHERE ED_EMPNBR = {0}", empnbr);
+                Host.Sql("DELETE FROM " + t + " WHERE VT_EMPNBR = {0}", empnbr);
+            Host.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR = {0}", empnbr);
+            Host.Sql("DELETE FROM HREMP WHERE ED_EMPNBR = {0}", empnbr);
             var e = new HREMP { ED_COMPNO = "001", ED_EMPNBR = empnbr, ED_SURNAME = surname, ED_FNAME = "Ann", ED_EMP = "A", ED_PROV = "RQ", ED_DEPTNO = "RQD", ED_EMAIL = Mail(empnbr), ED_DOH = new DateTime(2015, 4, 1) };
             if (with != null) with(e);
-            using (var ctx = Ctx()) new EmployeeRepository(ctx).AddEmployee(e);
+            using (var ctx = Host.Ctx()) new EmployeeRepository(ctx).AddEmployee(e);
             User("req" + empnbr, empnbr, true);
             return e;
         }
@@ -59,15 +55,15 @@ namespace TelsaVio.Tests
         /// <summary>User userid; one who is not employee-based sees department RQD.</summary>
         public static void User(string userid, int empnbr, bool ebased, params string[] rights)
         {
-            Sql("DELETE FROM HR_SECURE_BASIC WHERE USERID = {0}", userid);
-            Sql("DELETE FROM HRPASDEP WHERE PD_USERID = {0}", userid);
-            Sql("DELETE FROM HR_SECURE_ACCESS WHERE USERID = {0}", userid);
-            using (var ctx = Ctx())
+            Host.Sql("DELETE FROM HR_SECURE_BASIC WHERE USERID = {0}", userid);
+            Host.Sql("DELETE FROM HRPASDEP WHERE PD_USERID = {0}", userid);
+            Host.Sql("DELETE FROM HR_SECURE_ACCESS WHERE USERID = {0}", userid);
+            using (var ctx = Host.Ctx())
                 new UsersRepository(ctx).AddUser(new HR_SECURE_BASIC { COMPNO = "001", USERID = userid, USERNAME = userid, PassWord = "pw", EMPNBR = empnbr, Empnbr_Based = ebased });
             if (!ebased)
-                Sql("INSERT INTO HRPASDEP (PD_USERID, PD_DEPT) VALUES ({0}, {1})", userid, "RQD");
+                Host.Sql("INSERT INTO HRPASDEP (PD_USERID, PD_DEPT) VALUES ({0}, {1})", userid, "RQD");
             foreach (var f in rights)
-                using (var ctx = Ctx())
+                using (var ctx = Host.Ctx())
                     new PermissionsRepository(ctx).AddPermission(new HR_SECURE_ACCESS { COMPNO = "001", USERID = userid, FUNCTION = f, ACCESSABLE = true, Maintainable = true });
         }
 
@@ -86,7 +82,7 @@ namespace TelsaVio.Tests
         /// <summary>The page's repository of the signed-in employee (or supervisor) empnbr, on a context of its own.</summary>
         public static RequestRepository Repo(int empnbr, int shown = 0)
         {
-            return new RequestRepository(Ctx(), Serial, (shown == 0 ? empnbr : shown).ToString(), empnbr.ToString(), Mail(empnbr), "req" + empnbr);
+            return new RequestRepository(Host.Ctx(), Serial, (shown == 0 ? empnbr : shown).ToString(), empnbr.ToString(), Mail(empnbr), "req" + empnbr);
         }
 
         /// <summary>Submits r as the request page does; its request number.</summary>
@@ -98,13 +94,13 @@ namespace TelsaVio.Tests
         /// <summary>The stored request of number id, read afresh.</summary>
         public static HR_VACTIMEOFF_REQ Get(int id)
         {
-            using (var repo = new RequestRepository(Ctx())) return repo.GetRequestById(id);
+            using (var repo = new RequestRepository(Host.Ctx())) return repo.GetRequestById(id);
         }
 
         /// <summary>The days (and hours) of request id in the work table.</summary>
         public static string Days(int id)
         {
-            using (var w = new WRKRequestRepository(Ctx()))
+            using (var w = new WRKRequestRepository(Host.Ctx()))
                 return string.Join(" ", w.GetWrkRequestsByReqID(id).OrderBy(x => x.VT_DOR).Select(x => x.VT_DOR.Value.ToString("MM-dd") + "=" + x.VT_HRS.Value.ToString("0.##") + (x.VT_APPROVED == "APPROVED" ? "A" : "")));
         }
 

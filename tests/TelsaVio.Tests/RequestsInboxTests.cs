@@ -73,7 +73,7 @@ namespace TelsaVio.Tests
 
         static void Attendance(int empnbr, DateTime d, string reason, decimal hrs, int? reqid = null)
         {
-            using (var a = new AttendanceRepository(Ctx()))
+            using (var a = new AttendanceRepository(Host.Ctx()))
                 a.AddAttendance(new HR_ATTENDANCE { AD_COMPNO = "001", AD_EMPNBR = empnbr, AD_DOA = d, AD_REASON = reason, AD_HRS = hrs, AD_REQID = reqid, AD_SOURCE = "ESSAP" });
         }
 
@@ -136,7 +136,7 @@ namespace TelsaVio.Tests
             var s = Get(id);
             Assert.Equal(new object[] { "SUBMITTED", "req7030" }, new object[] { s.VT_APPROVED, s.VT_USERID });
             Assert.Equal("07-02=8 07-03=8", Days(id));
-            using (var a = new AttendanceRepository(Ctx()))
+            using (var a = new AttendanceRepository(Host.Ctx()))
                 Assert.Equal(new[] { Fri }, a.GetAttendance(7038, Monday, Fri).Select(x => x.AD_DOA.Value).ToArray());
         }
     }

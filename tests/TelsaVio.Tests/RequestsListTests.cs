@@ -162,7 +162,7 @@ namespace TelsaVio.Tests
         {
             Employee(7051);
             int id = Submit(New(7051, Wed, Thu));
-            Sql("DELETE FROM HR_VACTIMEOFF_REQ_WRK WHERE VT_REQID = {0}", id);
+            Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ_WRK WHERE VT_REQID = {0}", id);
             using (var repo = Repo(7051))
             {
                 Assert.Equal(1, repo.ResetWorkTable(7051));

@@ -32,7 +32,7 @@ namespace TelsaVio.Tests
         {
             Employee(7011);
             int id = Submit(New(7011, Wed, Wed));
-            using (var w = new WRKRequestRepository(Ctx(), Serial, "7011", "7011", "req7011", true))
+            using (var w = new WRKRequestRepository(Host.Ctx(), Serial, "7011", "7011", "req7011", true))
                 w.AddWrkRequest(new HR_VACTIMEOFF_REQ_WRK { VT_REQID = id + 5, VT_EMPNBR = 7011, VT_DOR = Thu, VT_HRS = 8, VT_REASON = "VAC" });
             Assert.Equal(id + 6, Submit(New(7011, Fri, Fri)));
         }
@@ -61,7 +61,7 @@ namespace TelsaVio.Tests
         {
             Employee(7013);
             int id;
-            using (var repo = new RequestRepository(Ctx(), "S/N - 2411W", "7013", "7013", Mail(7013), "req7013"))
+            using (var repo = new RequestRepository(Host.Ctx(), "S/N - 2411W", "7013", "7013", Mail(7013), "req7013"))
                 id = repo.AddRequestByCopy(New(7013, Wed, Wed, "FX+"));
             Assert.Equal(Wed.AddDays(30), Get(id).VT_BANKHRS_EXP);
             using (var repo = Repo(7013)) id = repo.AddRequestByCopy(New(7013, Thu, Thu, "FX+"));

@@ -10,37 +10,33 @@ namespace TelsaVio.Tests
     /// <summary>Rows of issue 11's tests (employees 11000–11999, user ids "usr…"), put in through the project's repositories.</summary>
     static class UserData
     {
-        public static INFOHRDBDataContext Ctx() { return new INFOHRDBDataContext(Host.ConnectionString); }
-
-        public static int Sql(string q, params object[] a) { using (var c = Ctx()) return c.ExecuteCommand(q, a); }
-
         public static HR_SECURE_BASIC User(string userid, int? empnbr, string name = null, bool ebased = false, string template = null)
         {
-            Sql("DELETE FROM HR_SECURE_BASIC WHERE USERID = {0}", userid);
+            Host.Sql("DELETE FROM HR_SECURE_BASIC WHERE USERID = {0}", userid);
             var u = new HR_SECURE_BASIC { USERID = userid, EMPNBR = empnbr, USERNAME = name ?? userid, PassWord = "pw" + userid,
                 Empnbr_Based = ebased, SECURE_TEMPLATE = template, LDATE = DateTime.Now };
-            using (var ctx = Ctx()) new UsersRepository(ctx).AddUser(u);
+            using (var ctx = Host.Ctx()) new UsersRepository(ctx).AddUser(u);
             return u;
         }
 
         public static HREMP Emp(int empnbr, string surname, string dept = "U10", string div = "U1", string email = null, string emp = "FT", Action<HREMP> with = null)
         {
-            Sql("DELETE FROM HREMP WHERE ED_EMPNBR = {0}", empnbr);
+            Host.Sql("DELETE FROM HREMP WHERE ED_EMPNBR = {0}", empnbr);
             var e = new HREMP { ED_EMPNBR = empnbr, ED_SURNAME = surname, ED_FNAME = "Ann", ED_DEPTNO = dept, ED_DIV = div, ED_EMAIL = email, ED_EMP = emp };
             if (with != null) with(e);
-            using (var ctx = Ctx()) new EmployeeRepository(ctx).AddEmployee(e);
+            using (var ctx = Host.Ctx()) new EmployeeRepository(ctx).AddEmployee(e);
             return e;
         }
 
         public static void Email(string userid, string address, bool super = false)
         {
-            Sql("DELETE FROM HR_EMAIL WHERE EM_USERID = {0}", userid);
-            using (var ctx = Ctx()) new EmailRepository(ctx).AddEmail(new HR_EMAIL { EM_USERID = userid, EM_ADDRESS = address, EM_IS_SUPER = super, EM_USERNAME = userid });
+            Host.Sql("DELETE FROM HR_EMAIL WHERE EM_USERID = {0}", userid);
+            using (var ctx = Host.Ctx()) new EmailRepository(ctx).AddEmail(new HR_EMAIL { EM_USERID = userid, EM_ADDRESS = address, EM_IS_SUPER = super, EM_USERNAME = userid });
         }
 
         public static void DeptSecurity(string userid, string dept, string div = null, string excl = null, string incl = null)
         {
-            Sql("INSERT INTO HRPASDEP (PD_USERID, PD_DEPT, PD_DIV, PD_EXCLEMPNBR, PD_INCLEMPNBR) VALUES ({0}, {1}, {2}, {3}, {4})", userid, dept, div ?? "", excl ?? "", incl ?? "");
+            Host.Sql("INSERT INTO HRPASDEP (PD_USERID, PD_DEPT, PD_DIV, PD_EXCLEMPNBR, PD_INCLEMPNBR) VALUES ({0}, {1}, {2}, {3}, {4})", userid, dept, div ?? "", excl ?? "", incl ?? "");
         }
     }
 
@@ -63,7 +59,7 @@ namespace TelsaVio.Tests
             UserData.Emp(11002, "Acct");
             UserData.User("usracct", 11002, "Acct User", ebased: true);
             UserData.Email("usracct", "acct@u11.test");
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new UsersRepository(ctx);
                 var u = repo.GetUser("usracct");
@@ -82,7 +78,7 @@ namespace TelsaVio.Tests
             Assert.Equal("", UsersRepository.GetUserFullName("usrnobody"));
             Assert.True(UsersRepository.IsEmployeeBased("usracct"));
             Assert.False(UsersRepository.IsEmployeeBased("usrnobody"));
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new UsersRepository(ctx);
                 repo.DeleteUser(repo.GetUser("usracct").ID);
@@ -93,13 +89,13 @@ namespace TelsaVio.Tests
         [Fact]
         public void WebServiceTokensLiveTwentyMinutesAndOneLoginReplacesTheLast()
         {
-            UserData.Sql("DELETE FROM HR_WEBSERVSECURITY WHERE WS_USERID = {0}", "usrtoken");
+            Host.Sql("DELETE FROM HR_WEBSERVSECURITY WHERE WS_USERID = {0}", "usrtoken");
             string first = WSSecurityRepository.AddUserToken("usrtoken", "s1");
             string token = WSSecurityRepository.AddUserToken("usrtoken", "s2");
             Assert.False(WSSecurityRepository.IsValidToken(first));
             Assert.True(WSSecurityRepository.IsValidToken(token));
             Assert.False(WSSecurityRepository.IsValidToken("no-such-token"));
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new WSSecurityRepository(ctx);
                 var t = repo.GetToken(token).Single();
@@ -110,7 +106,7 @@ namespace TelsaVio.Tests
                 Assert.Empty(repo.GetTokenByUser("usrtoken"));
             }
             Assert.False(WSSecurityRepository.IsValidToken(token));
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new WSSecurityRepository(ctx);
                 Assert.Equal(1, repo.ClearUserTokens("usrtoken"));
@@ -129,10 +125,10 @@ namespace TelsaVio.Tests
         [Fact]
         public void PermissionsComeFromTheUsersTemplate()
         {
-            UserData.Sql("DELETE FROM HR_SECURE_ACCESS WHERE USERID LIKE {0}", "usrp%");
+            Host.Sql("DELETE FROM HR_SECURE_ACCESS WHERE USERID LIKE {0}", "usrp%");
             UserData.User("usrpclerk", 11003, template: "usrptpl");
             UserData.User("usrpown", 11004, template: "TEMPLATE");
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new PermissionsRepository(ctx);
                 Permission(repo, "usrptpl", "Requests", true, true);
@@ -153,7 +149,7 @@ namespace TelsaVio.Tests
             Assert.False(PermissionsRepository.HasFullPermission("usrpclerk", "Reports", perms));
             Assert.False(PermissionsRepository.HasFullPermission("usrpclerk", "Setup", perms));
 
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
             {
                 var repo = new PermissionsRepository(ctx);
                 Assert.Equal(3, repo.GetPermissionsByUser("usrpclerk").Count);
@@ -182,7 +178,7 @@ namespace TelsaVio.Tests
         [Fact]
         public void DepartmentSecurityListsTheUsersEmployees()
         {
-            UserData.Sql("DELETE FROM HRPASDEP WHERE PD_USERID LIKE {0}", "usrd%");
+            Host.Sql("DELETE FROM HRPASDEP WHERE PD_USERID LIKE {0}", "usrd%");
             UserData.Emp(11010, "Dept", dept: "U11");
             UserData.Emp(11011, "Dept", dept: "U11", div: "U2");
             UserData.Emp(11012, "Other", dept: "U12");
@@ -198,17 +194,17 @@ namespace TelsaVio.Tests
             Assert.Equal("11010,11012,11013", UsersRepository.GetEmployeeNumberInMyDepartmentSecurity("usrdsec"));
             Assert.True(EmployeeRepository.IsInMyDepartmentSecurity("usrdsec", 11012));
             Assert.False(EmployeeRepository.IsInMyDepartmentSecurity("usrdsec", 11011));
-            using (var ctx = UserData.Ctx())
+            using (var ctx = Host.Ctx())
                 Assert.Equal("11010,11013", new EmployeeRepository(ctx).GetEmployeeEmpnbrList("usrdsec", "ED_EMPNBR IN (11013, 11010)"));
         }
 
         [Fact]
         public void RequestsSubmittedToMeJoinMyDepartmentsEmployees()
         {
-            UserData.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11000 AND 11999");
-            UserData.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_SUPER, VT_APPROVED, VT_REQID) VALUES ({0}, {1}, {2}, {3})", 11021, 11020, "SUBMITTED", 1);
-            UserData.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_SUPEREMAIL, VT_APPROVED, VT_REQID) VALUES ({0}, {1}, {2}, {3})", 11022, "boss@u11.test", "APPROVED", 2);
-            UserData.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_SUPER, VT_APPROVED, VT_REQID, VT_DELFLAG) VALUES ({0}, {1}, {2}, {3}, 1)", 11023, 11020, "SUBMITTED", 3);
+            Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11000 AND 11999");
+            Host.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_SUPER, VT_APPROVED, VT_REQID) VALUES ({0}, {1}, {2}, {3})", 11021, 11020, "SUBMITTED", 1);
+            Host.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_SUPEREMAIL, VT_APPROVED, VT_REQID) VALUES ({0}, {1}, {2}, {3})", 11022, "boss@u11.test", "APPROVED", 2);
+            Host.Sql("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_SUPER, VT_APPROVED, VT_REQID, VT_DELFLAG) VALUES ({0}, {1}, {2}, {3}, 1)", 11023, 11020, "SUBMITTED", 3);
             Assert.Equal("11010,11021", EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "boss@u11.test", "11010"));
             Assert.Equal("11010,11021,11022", EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "boss@u11.test", "11010", "ALL").Split(',').OrderBy(s => s).Aggregate((a, b) => a + "," + b));
             Assert.Throws<Exception>(() => EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "", "11010"));
@@ -217,13 +213,13 @@ namespace TelsaVio.Tests
         [Fact]
         public void PickListsShowTheUsersDepartmentsAndDivisions()
         {
-            UserData.Sql("DELETE FROM HRPASDEP WHERE PD_USERID LIKE {0}", "usrl%");
-            UserData.Sql("DELETE FROM HRDEPT WHERE DF_NBR LIKE {0}", "U1%");
-            UserData.Sql("DELETE FROM HR_DIVISION WHERE DIV IN ('U1', 'U2')");
+            Host.Sql("DELETE FROM HRPASDEP WHERE PD_USERID LIKE {0}", "usrl%");
+            Host.Sql("DELETE FROM HRDEPT WHERE DF_NBR LIKE {0}", "U1%");
+            Host.Sql("DELETE FROM HR_DIVISION WHERE DIV IN ('U1', 'U2')");
             foreach (var d in new[] { new[] { "U11", "Zeta" }, new[] { "U12", "Alpha" }, new[] { "U13", "Beta" } })
-                UserData.Sql("INSERT INTO HRDEPT (DF_NBR, DF_NAME) VALUES ({0}, {1})", d[0], d[1]);
+                Host.Sql("INSERT INTO HRDEPT (DF_NBR, DF_NAME) VALUES ({0}, {1})", d[0], d[1]);
             foreach (var d in new[] { new[] { "U1", "North" }, new[] { "U2", "East" } })
-                UserData.Sql("INSERT INTO HR_DIVISION (DIV, Division_Name) VALUES ({0}, {1})", d[0], d[1]);
+                Host.Sql("INSERT INTO HR_DIVISION (DIV, Division_Name) VALUES ({0}, {1})", d[0], d[1]);
             UserData.DeptSecurity("usrlist", "U11", div: "U1");
             UserData.DeptSecurity("usrlist", "U12");
 
