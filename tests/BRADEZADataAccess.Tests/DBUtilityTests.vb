@@ -6,8 +6,10 @@ Public Class DBUtilityTests
     Public Sub New()
         db.ExecuteNonQuery("DELETE FROM HREMP WHERE ED_EMPNBR BETWEEN 11900 AND 11999")
         db.ExecuteNonQuery("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11900 AND 11999")
-        db.ExecuteNonQuery("INSERT INTO HREMP (ED_EMPNBR, ED_SURNAME, ED_DEPTNO, ED_LDAY, ED_SMOKER, ED_WITHSPOUSE) " &
-                           "VALUES (11900, 'ONE', 'U19', NULL, 0, 0), (11901, 'TWO', 'U19', '2020-01-31', 0, 0)")
+        Using ctx As New INFOHRDBDataContext(ConnectionString)
+            ctx.ExecuteCommand("INSERT INTO HREMP (ED_EMPNBR, ED_SURNAME, ED_DEPTNO, ED_SMOKER, ED_WITHSPOUSE) VALUES ({0}, {1}, {2}, {3}, {3})", 11900, "ONE", "U19", False)
+            ctx.ExecuteCommand("INSERT INTO HREMP (ED_EMPNBR, ED_SURNAME, ED_DEPTNO, ED_LDAY, ED_SMOKER, ED_WITHSPOUSE) VALUES ({0}, {1}, {2}, {3}, {4}, {4})", 11901, "TWO", "U19", New Date(2020, 1, 31), False)
+        End Using
     End Sub
 
     <Fact>
@@ -23,7 +25,9 @@ Public Class DBUtilityTests
 
     <Fact>
     Public Sub ProceduresRunWithTheirParameters()
-        db.ExecuteNonQuery("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_REASON, VT_APPROVED, VT_REQID) VALUES (11900, 'VAC', 'APPROVED', 1190001), (11900, 'VAC', 'SUBMITTED', 1190002)")
+        Using ctx As New INFOHRDBDataContext(ConnectionString)
+            ctx.ExecuteCommand("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_REASON, VT_APPROVED, VT_REQID) VALUES ({0}, {1}, {2}, {3}), ({0}, {1}, {4}, {5})", 11900, "VAC", "APPROVED", 1190001, "SUBMITTED", 1190002)
+        End Using
         Dim rtnval As String = Nothing
         Dim status As Integer = -1
         ' the dashboard's form: the standard parameters, the return status and @Result

@@ -27,7 +27,9 @@ Public Class DataContextTests
     <Fact>
     Public Sub DBUtilityRunsTheProjectsTSql()
         Dim db As New DBUtility(ConnectionString)
-        db.ExecuteNonQuery("INSERT INTO HREMP (ED_EMPNBR, ED_FNAME, ED_SURNAME, ED_SMOKER, ED_WITHSPOUSE) VALUES (2002, 'carl', 'DUNN', 0, 0)")
+        Using ctx As New INFOHRDBDataContext(ConnectionString)
+            ctx.ExecuteCommand("INSERT INTO HREMP (ED_EMPNBR, ED_FNAME, ED_SURNAME, ED_SMOKER, ED_WITHSPOUSE) VALUES ({0}, {1}, {2}, {3}, {3})", 2002, "carl", "DUNN", False)
+        End Using
         Assert.Equal("DUNN, Carl", db.ExecuteScalar("SELECT TOP 1 ED_SURNAME + ', ' + dbo.InitCap(ISNULL(ED_FNAME, '')) FROM HREMP WHERE ED_EMPNBR = 2002"))
         Dim t As DataTable = db.ExecuteReader("SELECT TOP (1) ED_EMPNBR 'Number', ISNULL(ED_PROV, 'none') AS 'Middle' FROM HREMP WHERE ED_EMPNBR = 2002")
         Assert.Equal(2002, t.Rows(0)("Number"))
@@ -40,11 +42,11 @@ Public Class DataContextTests
             ctx.ExecuteCommand("INSERT INTO HR_VACTIMEOFF_REQ (VT_EMPNBR, VT_REQID) VALUES ({0}, {1})", 2003, 41)
             Assert.True(ctx.GetNextRequestID() > 41)
 
-            ctx.ExecuteCommand("INSERT INTO HRPARCO (PC_NEXT_AVAILABLE_NBR, PC_ENTOUT, PC_ENTOUTS, PC_MULTI, PC_SYSTEM_EMPLOYEE) VALUES ({0}, 'H', 'H', 0, 0)", 500)
+            ctx.ExecuteCommand("INSERT INTO HRPARCO (PC_NEXT_AVAILABLE_NBR, PC_ENTOUT, PC_ENTOUTS, PC_MULTI, PC_SYSTEM_EMPLOYEE) VALUES ({0}, {1}, {1}, {2}, {2})", 500, "H", False)
             Assert.Equal(500, ctx.GetNextApplicantNumber())
             Assert.Equal(501, ctx.GetNextApplicantNumber())
 
-            ctx.ExecuteCommand("INSERT INTO HREMP (ED_EMPNBR, ED_DEPTNO, ED_SMOKER, ED_WITHSPOUSE) VALUES ({0}, {1}, 0, 0)", 2004, "D2004")
+            ctx.ExecuteCommand("INSERT INTO HREMP (ED_EMPNBR, ED_DEPTNO, ED_SMOKER, ED_WITHSPOUSE) VALUES ({0}, {1}, {2}, {2})", 2004, "D2004", False)
             Dim list As String = Nothing
             Assert.Equal(1, ctx.spHR_getEmplistBasedOnDS("00000000001", "dbtester", "ED_DEPTNO = 'D2004'", list))
             Assert.Equal("2004", list.Trim(","c))
@@ -69,7 +71,7 @@ Public Class DataContextTests
     <Fact>
     Public Sub TheMappedFunctionsAnswer()
         Using ctx As New INFOHRDBDataContext(ConnectionString)
-            ctx.ExecuteCommand("INSERT INTO HRTABL (TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN, TB_ABSENCE) VALUES ('ADRE', {0}, {1}, 0, 0, 1)", "SICK2006", "Sick day")
+            ctx.ExecuteCommand("INSERT INTO HRTABL (TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN, TB_ABSENCE) VALUES ({0}, {1}, {2}, {3}, {3}, {4})", "ADRE", "SICK2006", "Sick day", False, True)
             Assert.True(ctx.IsAbscentType("SICK2006"))
             Assert.Equal("Sick day", ctx.GetCodeDesc("SICK2006", "ADRE"))
             Assert.Equal("1", ctx.GetSafeDenominator(" 0 "))

@@ -37,7 +37,7 @@ namespace TelsaVio.Tests
             Host.Sql("DELETE FROM HR_JOB_HISTORY WHERE JH_EMPNBR = 11100");
             Host.Sql("DELETE FROM HRPASDEP WHERE PD_USERID = 'usrprof'");
             Host.Sql("DELETE FROM HRDEPT WHERE DF_NBR = 'U14'");
-            Host.Sql("INSERT INTO HRDEPT (DF_NBR, DF_NAME) VALUES ('U14', 'HUMAN RESOURCES')");
+            Host.Sql("INSERT INTO HRDEPT (DF_NBR, DF_NAME) VALUES ({0}, {1})", "U14", "HUMAN RESOURCES");
             Code("LOCN", "U1TO", "TORONTO WEST");
             JobCode("U1CLK", "SENIOR CLERK");
             Job(11100, "U1CLK", "2020-01-01");

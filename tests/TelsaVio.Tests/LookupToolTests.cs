@@ -33,7 +33,7 @@ namespace TelsaVio.Tests
             Host.Sql("DELETE FROM HR_ATTENDANCE WHERE AD_EMPNBR BETWEEN 11150 AND 11154");
             Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_EMPNBR BETWEEN 11150 AND 11154");
             Host.Sql("DELETE FROM HRTABL WHERE TB_NAME = 'ADRE' AND TB_KEY = 'U1VAC'");
-            Host.Sql("INSERT INTO HRTABL (TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN) VALUES ('ADRE', 'U1VAC', 'VACATION DAY', 0, 0)");
+            Host.Sql("INSERT INTO HRTABL (TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN) VALUES ({0}, {1}, {2}, {3}, {4})", "ADRE", "U1VAC", "VACATION DAY", false, false);
             UserData.Emp(11150, "SMITH");
             UserData.Emp(11151, "jones", emp: "LOA");
             Attendance(11150, "U1VAC");
@@ -82,7 +82,7 @@ namespace TelsaVio.Tests
             Request(11156, "WONT", "U1DEL", "2024-03-11", "2024-03-11", "SUBMITTED", 1115503, deleted: true);
             Attendance(11155, "U1VAC");
             Attendance(11156, "U1PER");
-            Host.Sql("INSERT INTO HRATT_MATRIX (AM_REASON, AM_PT) VALUES ('U1VAC', 'X,U1P'), ('U1PER', 'U1PX')");
+            Host.Sql("INSERT INTO HRATT_MATRIX (AM_REASON, AM_PT) VALUES ({0}, {1}), ({2}, {3})", "U1VAC", "X,U1P", "U1PER", "U1PX");
 
             var ess = new ESSUtil(Host.Ctx(), "1");
             const string sec = "ED_EMPNBR BETWEEN 11155 AND 11159";

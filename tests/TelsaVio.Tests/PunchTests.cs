@@ -43,7 +43,7 @@ namespace TelsaVio.Tests
         [Fact]
         public void PunchesAreAddedClosedEditedListedAndDeleted()
         {
-            Host.Sql("INSERT INTO HR_PROJECT_CODE (COMPNO, PROJECT_CODE, DESCRIPTION, SPLIT) VALUES ('001', 'A8P1', 'Paving', 0)");
+            Host.Sql("INSERT INTO HR_PROJECT_CODE (COMPNO, PROJECT_CODE, DESCRIPTION, SPLIT) VALUES ({0}, {1}, {2}, {3})", "001", "A8P1", "Paving", false);
             MasterTRepository.AddAttReason("A8RG", "Regular", "att2");
             var done = AttTs.Row(8100, D, "A8RG", 4, 8100, D.AddHours(8), D.AddHours(12));
             done.AD_PROJECT_CODE = "A8P1";

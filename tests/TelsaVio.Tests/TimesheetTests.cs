@@ -34,13 +34,13 @@ namespace TelsaVio.Tests
         {
             Reason("A8T1", "Zeta punch"); Reason("A8T2", "Alpha hours"); Reason("A8T3", "Hidden");
             TemplateReason(8201, "A8T1", punch: true, repeat: 3); TemplateReason(8201, "A8T2", punch: false); TemplateReason(8201, "A8T3", display: false);
-            Host.Sql("INSERT INTO HRTABL (TB_COMPNO, TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN) VALUES ('001', 'A8TB', 'K1', 'One', 0, 0)");
-            Host.Sql("INSERT INTO HR_PROJECT_CODE (COMPNO, PROJECT_CODE, DESCRIPTION, SPLIT) VALUES ('001', 'A8P2', 'Roads', 0)");
-            Host.Sql("INSERT INTO HRDEPT (DF_CO, DF_NBR, DF_NAME) VALUES ('001', 'A8D1', 'Works')");
-            Host.Sql("INSERT INTO HRGL (GL_NO, GL_DESCR) VALUES ('A8-100', 'Road repair')");
-            Host.Sql("INSERT INTO HRGL (GL_NO, GL_DESCR) VALUES ('A8-200', 'Snow')");
-            Host.Sql("INSERT INTO HR_DEPTGL_MATRIX (DG_DEPTNO, DG_GLNO) VALUES ('A8D1', 'A8-200')");
-            Host.Sql("INSERT INTO HR_DEPTGL_MATRIX (DG_DEPTNO, DG_GLNO) VALUES ('A8D1', 'A8-100')");
+            Host.Sql("INSERT INTO HRTABL (TB_COMPNO, TB_NAME, TB_KEY, TB_DESC, TB_INDICATOR, TB_SEN) VALUES ({0}, {1}, {2}, {3}, {4}, {5})", "001", "A8TB", "K1", "One", false, false);
+            Host.Sql("INSERT INTO HR_PROJECT_CODE (COMPNO, PROJECT_CODE, DESCRIPTION, SPLIT) VALUES ({0}, {1}, {2}, {3})", "001", "A8P2", "Roads", false);
+            Host.Sql("INSERT INTO HRDEPT (DF_CO, DF_NBR, DF_NAME) VALUES ({0}, {1}, {2})", "001", "A8D1", "Works");
+            Host.Sql("INSERT INTO HRGL (GL_NO, GL_DESCR) VALUES ({0}, {1})", "A8-100", "Road repair");
+            Host.Sql("INSERT INTO HRGL (GL_NO, GL_DESCR) VALUES ({0}, {1})", "A8-200", "Snow");
+            Host.Sql("INSERT INTO HR_DEPTGL_MATRIX (DG_DEPTNO, DG_GLNO) VALUES ({0}, {1})", "A8D1", "A8-200");
+            Host.Sql("INSERT INTO HR_DEPTGL_MATRIX (DG_DEPTNO, DG_GLNO) VALUES ({0}, {1})", "A8D1", "A8-100");
             AttTs.Add(AttTs.Row(8200, D, "A8T1", 2, 8201));
             int second = AttTs.Add(AttTs.Row(8200, D, "A8T1", 2, 8201));
 
