@@ -7,7 +7,25 @@ public sealed class SQuery : St { public List<Tok> T; }
 public sealed class SDeclare : St { public List<DeclVar> Vars = new(); }
 public sealed class DeclVar { public string Name; public TypeSpec Type; public List<Tok> Init, TableDef, Cursor; }
 public sealed class SSet : St { public string Var, Op; public List<Tok> Expr; }
-public sealed class SSelAssign : St { public List<(string var, string op, List<Tok> expr)> Items = new(); public List<Tok> Head = new(), Tail = new(); }
+public sealed class SSelAssign : St
+{
+    public List<(string var, string op, List<Tok> expr)> Items = new(); public List<Tok> Head = new(), Tail = new();
+
+    // The SELECT whose columns are the assigned values (`@v += x` selects `@v + (x)`).
+    public List<Tok> Query()
+    {
+        var toks = new List<Tok>(Head);
+        for (int k = 0; k < Items.Count; k++)
+        {
+            if (k > 0) toks.Add(new Tok(K.Op, ","));
+            var it = Items[k];
+            if (it.op.Length == 2) { toks.Add(new Tok(K.Var, it.var)); toks.Add(new Tok(K.Op, it.op[0].ToString())); toks.Add(new Tok(K.Op, "(")); toks.AddRange(it.expr); toks.Add(new Tok(K.Op, ")")); }
+            else toks.AddRange(it.expr);
+        }
+        toks.AddRange(Tail);
+        return toks;
+    }
+}
 public sealed class SIf : St { public List<Tok> Cond; public St Then, Else; }
 public sealed class SWhile : St { public List<Tok> Cond; public St Body; }
 public sealed class SBlock : St { public List<St> Body = new(); }

@@ -196,15 +196,7 @@ public sealed class Session : IDisposable
                 }
             case SSelAssign sa:
                 {
-                    var toks = new List<Tok>(sa.Head);
-                    for (int k = 0; k < sa.Items.Count; k++)
-                    {
-                        if (k > 0) toks.Add(new Tok(K.Op, ","));
-                        var it = sa.Items[k];
-                        if (it.op.Length == 2) { toks.Add(new Tok(K.Var, it.var)); toks.Add(new Tok(K.Op, it.op[0].ToString())); toks.Add(new Tok(K.Op, "(")); toks.AddRange(it.expr); toks.Add(new Tok(K.Op, ")")); }
-                        else toks.AddRange(it.expr);
-                    }
-                    toks.AddRange(sa.Tail);
+                    var toks = sa.Query();
                     var rows = Rows(Translator.Translate(toks, f.TableVars), f);
                     if (rows.Count > 0)
                         for (int k = 0; k < sa.Items.Count; k++) { var v = Lookup(f, sa.Items[k].var); v.Value = Conv(rows[^1][k], v.Type); }
