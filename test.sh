@@ -5,4 +5,5 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 bash stubs/SqlServer/start.sh
 dotnet build BackEnd.sln
-dotnet test BackEnd.sln --no-build
+# One test project at a time: they share the stand-in's database and its request numbers.
+dotnet test BackEnd.sln --no-build -m:1
