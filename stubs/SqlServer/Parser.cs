@@ -5,7 +5,7 @@ namespace SqlServerStub;
 public abstract class St { }
 public sealed class SQuery : St { public List<Tok> T; }
 public sealed class SDeclare : St { public List<DeclVar> Vars = new(); }
-public sealed class DeclVar { public string Name; public TypeSpec Type; public List<Tok> Init, TableDef, Cursor; }
+public sealed class DeclVar { public string Name; public TypeSpec Type; public List<Tok> Init, TableDef; }
 public sealed class SSet : St { public string Var, Op; public List<Tok> Expr; }
 public sealed class SSelAssign : St
 {
@@ -33,11 +33,6 @@ public sealed class SReturn : St { public List<Tok> Expr; }
 public sealed class SExec : St { public string RetVar, Proc; public List<ExecArg> Args = new(); public List<Tok> Dynamic; }
 public sealed class ExecArg { public string Name; public List<Tok> Expr; public bool Out; }
 public sealed class STran : St { public string Kind; }
-public sealed class SBreak : St { public bool Continue; }
-public sealed class SNoop : St { }
-public sealed class SRaise : St { public List<List<Tok>> Args; }
-public sealed class STry : St { public St Try, Catch; }
-public sealed class SCursor : St { public string Kind, Name; public List<string> Into = new(); }
 public sealed class SCreateProc : St { public string Name; public bool Alter; public List<ProcParam> Params = new(); public List<St> Body = new(); public HashSet<string> TableVars; }
 public sealed class ProcParam { public string Name; public TypeSpec Type; public List<Tok> Default; public bool Out; }
 public sealed class SCreateFunc : St { public List<Tok> T; }
@@ -103,8 +98,7 @@ public sealed class Parser
     Exception Err(string m) => new TsqlException(m + " near '" + string.Join(" ", t.Skip(Math.Max(0, i - 3)).Take(8)) + "'");
 
     static readonly HashSet<string> StmtWords = new(StringComparer.OrdinalIgnoreCase) {
-        "DECLARE","IF","WHILE","BEGIN","RETURN","PRINT","DROP","CREATE","ALTER","TRUNCATE","ELSE","BREAK","CONTINUE",
-        "RAISERROR","COMMIT","ROLLBACK","USE","GOTO","OPEN","CLOSE","FETCH","DEALLOCATE","THROW","GRANT","MERGE","SAVE" };
+        "DECLARE","IF","WHILE","BEGIN","RETURN","DROP","CREATE","ALTER","TRUNCATE","ELSE","COMMIT","ROLLBACK","GRANT","MERGE" };
 
     public List<St> ParseBatch()
     {
@@ -267,20 +261,6 @@ public sealed class Parser
                         if (Cur != null && (Cur.Kind == K.Var || (Cur.Kind == K.Word && !AtStmtEnd))) i++;
                         return new STran { Kind = "begin" };
                     }
-                    if (n != null && n.Is("TRY"))
-                    {
-                        i += 2; var tb = new SBlock();
-                        while (More && !(Cur.Is("END") && At(i + 1) != null && At(i + 1).Is("TRY"))) { var s = ParseStmt(); if (s != null) tb.Body.Add(s); }
-                        i += 2;
-                        var cb = new SBlock();
-                        if (Cur != null && Cur.Is("BEGIN") && At(i + 1) != null && At(i + 1).Is("CATCH"))
-                        {
-                            i += 2;
-                            while (More && !(Cur.Is("END") && At(i + 1) != null && At(i + 1).Is("CATCH"))) { var s = ParseStmt(); if (s != null) cb.Body.Add(s); }
-                            i += 2;
-                        }
-                        return new STry { Try = tb, Catch = cb };
-                    }
                     i++; var b = new SBlock();
                     while (More && !Cur.Is("END")) { var s = ParseStmt(); if (s != null) b.Body.Add(s); while (More && Cur.Op(";")) i++; }
                     i++;
@@ -290,7 +270,6 @@ public sealed class Parser
                 i++; if (Cur != null && Cur.Is("TRAN", "TRANSACTION", "WORK")) i++;
                 if (Cur != null && (Cur.Kind == K.Var || (Cur.Kind == K.Word && !AtStmtEnd))) i++;
                 return new STran { Kind = w.ToLowerInvariant() };
-            case "SAVE": i += 2; if (More && !AtStmtEnd) i++; return new SNoop();
             case "IF":
                 {
                     i++; var s = new SIf { Cond = Until("COND") };
@@ -300,8 +279,6 @@ public sealed class Parser
                     return s;
                 }
             case "WHILE": { i++; var s = new SWhile { Cond = Until("COND") }; s.Body = ParseStmt(); return s; }
-            case "BREAK": i++; return new SBreak();
-            case "CONTINUE": i++; return new SBreak { Continue = true };
             case "DECLARE": return ParseDeclare();
             case "SET":
                 if (At(i + 1) != null && At(i + 1).Kind == K.Var)
@@ -322,7 +299,7 @@ public sealed class Parser
                 {
                     int k = i + 1;
                     if (At(k) != null && At(k).Is("DISTINCT", "ALL")) k++;
-                    if (At(k) != null && At(k).Is("TOP")) { k++; if (At(k).Op("(")) k = Match(k) + 1; else k++; if (At(k) != null && At(k).Is("PERCENT")) k++; }
+                    if (At(k) != null && At(k).Is("TOP")) { k++; if (At(k).Op("(")) k = Match(k) + 1; else k++; }
                     if (At(k) != null && At(k).Kind == K.Var && At(k + 1) != null && At(k + 1).Kind == K.Op && At(k + 1).Text.EndsWith("="))
                         return ParseSelAssign(k);
                     i++; var body = Until("SELECT"); body.Insert(0, c);
@@ -332,30 +309,6 @@ public sealed class Parser
             case "RETURN":
                 i++;
                 return new SReturn { Expr = AtStmtEnd ? null : Until("EXPR") };
-            case "PRINT": i++; Until("EXPR"); return new SNoop();
-            case "RAISERROR": case "THROW":
-                {
-                    i++; var args = new List<List<Tok>>();
-                    bool paren = Cur != null && Cur.Op("(");
-                    if (paren) i++;
-                    while (More && !AtStmtEnd && !Cur.Op(")")) { args.Add(Until("EXPR", true)); if (Cur != null && Cur.Op(",")) i++; }
-                    if (paren && Cur != null && Cur.Op(")")) i++;
-                    if (Cur != null && Cur.Is("WITH")) { i++; while (More && !AtStmtEnd) i++; }
-                    if (w == "THROW" && args.Count == 3) args = new() { args[1], args[0], args[2] };
-                    return new SRaise { Args = args };
-                }
-            case "OPEN": case "CLOSE": case "DEALLOCATE":
-                i++; if (Cur != null && Cur.Is("GLOBAL")) i++;
-                { var s = new SCursor { Kind = w.ToLowerInvariant(), Name = Cur.Low }; i++; return s; }
-            case "FETCH":
-                {
-                    i++; if (Cur.Is("NEXT", "PRIOR", "FIRST", "LAST")) i++; if (Cur.Is("FROM")) i++;
-                    var s = new SCursor { Kind = "fetch", Name = Cur.Low }; i++;
-                    if (Cur != null && Cur.Is("INTO")) { i++; while (Cur != null && Cur.Kind == K.Var) { s.Into.Add(Cur.Low); i++; if (Cur != null && Cur.Op(",")) i++; else break; } }
-                    return s;
-                }
-            case "USE": i += 2; return new SNoop();
-            case "GOTO": throw Err("GOTO is not supported");
             case "CREATE": case "ALTER":
                 {
                     var n = At(i + 1);
@@ -437,27 +390,16 @@ public sealed class Parser
         i++; var d = new SDeclare();
         while (Cur != null)
         {
-            var v = new DeclVar();
-            if (Cur.Kind == K.Var)
+            var v = new DeclVar { Name = Cur.Low }; i++;
+            if (Cur.Is("AS")) i++;
+            if (Cur.Is("TABLE"))
             {
-                v.Name = Cur.Low; i++;
-                if (Cur.Is("AS")) i++;
-                if (Cur.Is("TABLE"))
-                {
-                    i++; int e = Match(i); v.TableDef = Slice(i + 1, e); i = e + 1; TableVars.Add(v.Name);
-                }
-                else
-                {
-                    v.Type = ParseType();
-                    if (Cur != null && Cur.Op("=")) { i++; v.Init = Until("EXPR", true); }
-                }
+                i++; int e = Match(i); v.TableDef = Slice(i + 1, e); i = e + 1; TableVars.Add(v.Name);
             }
             else
-            {   // DECLARE name CURSOR [options] FOR select
-                v.Name = Cur.Low; i++;
-                while (Cur != null && !Cur.Is("FOR")) i++;
-                i++; int s = i; i++; i = ScanEnd(i, "SELECT"); v.Cursor = Slice(s, i);
-                if (Cur != null && Cur.Is("FOR")) { i++; while (Cur != null && Cur.Is("READ", "ONLY", "UPDATE")) i++; }
+            {
+                v.Type = ParseType();
+                if (Cur != null && Cur.Op("=")) { i++; v.Init = Until("EXPR", true); }
             }
             d.Vars.Add(v);
             if (Cur != null && Cur.Op(",")) i++; else break;

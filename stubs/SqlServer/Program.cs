@@ -182,8 +182,7 @@ static class Server
                         if ((flags & 1) != 0) s.TmBegin();
                         break;
                     }
-                case 9: s.TmSave(r.BVarChar()); break;
-                default: throw new TsqlException("distributed transactions are not supported by the stand-in");
+                default: throw new TsqlException("transaction manager request " + req + " is not supported by the stand-in");
             }
         });
     }

@@ -1,5 +1,5 @@
 // Stands in for: SQL Server's execution engine for one connection. Runs T-SQL batches, sp_executesql and stored
-// procedures: control flow (DECLARE, SET, IF, WHILE, EXEC, RETURN, cursors, TRY…CATCH) runs here, and every query
+// procedures: control flow (DECLARE, SET, IF, WHILE, EXEC, RETURN, transactions) runs here, and every query
 // and expression goes, translated, to PostgreSQL; results come back as TDS tokens.
 using System.Collections.Concurrent;
 using System.Globalization;
@@ -23,19 +23,17 @@ sealed class Frame
     public bool InProc;
     public int? Return;
     public List<string> Temps = new();
-    public Dictionary<string, List<Tok>> CursorDefs = new();
 }
 
-enum Flow { Next, Break, Continue, Return }
+enum Flow { Next, Return }
 
 public sealed class Session : IDisposable
 {
     public readonly NpgsqlConnection Pg;
     public NpgsqlTransaction Tx;
     public TokenWriter Out = new();
-    int tranDepth, lastRows, fetchStatus = -1, trySeq; long txId; bool noCount;
+    int tranDepth, lastRows; long txId; bool noCount;
     string lastTsql = "", lastPg = "";
-    readonly Dictionary<string, (List<object[]> rows, int pos)> cursors = new();
     static long txCounter;
     static readonly ConcurrentDictionary<string, (List<St>, HashSet<string>)> BatchCache = new();
     static readonly ConcurrentDictionary<string, SCreateProc> ProcCache = new();
@@ -117,8 +115,6 @@ public sealed class Session : IDisposable
         Out.EnvChange(commit ? (byte)9 : (byte)10, new byte[] { 0 }, TokenWriter.BBytes(BitConverter.GetBytes(txId)));
     }
 
-    public void TmSave(string name) { Tx?.Save(name); }
-
     public void Tm(Action a) => Request(a, false);
 
     /// <summary>The reset-connection flag of a pooled connection.</summary>
@@ -126,7 +122,7 @@ public sealed class Session : IDisposable
     {
         if (!keepTx && Tx != null) { try { Tx.Rollback(); } catch { } Tx = null; tranDepth = 0; }
         try { using var c = new NpgsqlCommand("DISCARD TEMP", Pg, Tx); c.ExecuteNonQuery(); } catch { }
-        noCount = false; cursors.Clear(); fetchStatus = -1;
+        noCount = false;
         Out.EnvChange(18, new byte[] { 0 }, new byte[] { 0 });
     }
 
@@ -178,7 +174,6 @@ public sealed class Session : IDisposable
                         Exec(Translator.Translate(toks, f.TableVars).Text);
                         f.Temps.Add(name);
                     }
-                    else if (v.Cursor != null) f.CursorDefs[v.Name] = v.Cursor;
                     else f.Vars[v.Name] = new Var(v.Type.Pg(true), v.Init == null ? null : Eval(v.Init, f));
                 }
                 return Flow.Next;
@@ -209,75 +204,20 @@ public sealed class Session : IDisposable
             case SWhile wh:
                 while (Cond(wh.Cond, f))
                 {
-                    var fl = Run(wh.Body, f);
-                    if (fl == Flow.Break) break;
-                    if (fl == Flow.Return) return fl;
+                    if (Run(wh.Body, f) == Flow.Return) return Flow.Return;
                 }
                 return Flow.Next;
-            case SBreak br: return br.Continue ? Flow.Continue : Flow.Break;
             case SReturn r:
                 f.Return = r.Expr == null ? 0 : Convert.ToInt32(Eval(r.Expr, f) ?? 0, CultureInfo.InvariantCulture);
                 return Flow.Return;
             case SExec e: Exec(e, f); return Flow.Next;
             case STran t: Tran(t.Kind); return Flow.Next;
-            case SNoop: return Flow.Next;
-            case SRaise ra:
-                {
-                    string msg = TokenWriter.Str(Eval(ra.Args[0], f) ?? "");
-                    int sev = ra.Args.Count > 1 ? Convert.ToInt32(Eval(ra.Args[1], f) ?? 16) : 16;
-                    int argi = 3;
-                    msg = System.Text.RegularExpressions.Regex.Replace(msg, "%[-+ 0#]*\\d*[sdiuxX]", m =>
-                        argi < ra.Args.Count ? TokenWriter.Str(Eval(ra.Args[argi++], f) ?? "(null)") : m.Value);
-                    if (sev >= 11) throw new TsqlException(msg);
-                    Out.Message(false, 50000, msg, (byte)sev);
-                    return Flow.Next;
-                }
-            case STry tc:
-                {
-                    string sp = null;
-                    if (Tx != null) { sp = "tsql_try" + (++trySeq); Tx.Save(sp); }
-                    var tx0 = Tx;
-                    try { var fl = Run(tc.Try, f); if (sp != null && Tx == tx0) Tx.Release(sp); return fl; }
-                    catch (Exception ex) when (ex is PostgresException or TsqlException)
-                    {
-                        if (sp != null && Tx == tx0) Tx.Rollback(sp);
-                        string msg = ex is PostgresException pe ? pe.MessageText : ex.Message;
-                        Exec("SELECT set_config('tsql.error_message', '" + msg.Replace("'", "''") + "', false)");
-                        return Run(tc.Catch, f);
-                    }
-                }
-            case SCursor c: Cursor(c, f); return Flow.Next;
             case SCreateProc: throw new TsqlException("CREATE/ALTER PROCEDURE must be the first statement in a query batch.", 111);
             case SCreateFunc cf:
                 Exec(lastPg = Translator.CompileFunction(cf.T, Describe));
                 return Flow.Next;
         }
         throw new TsqlException("statement not supported: " + s.GetType().Name);
-    }
-
-    void Cursor(SCursor c, Frame f)
-    {
-        switch (c.Kind)
-        {
-            case "open":
-                if (!f.CursorDefs.TryGetValue(c.Name, out var def)) throw new TsqlException($"A cursor with the name '{c.Name}' does not exist.", 16916);
-                cursors[c.Name] = (Rows(Translator.Translate(def, f.TableVars), f), 0);
-                break;
-            case "fetch":
-                {
-                    if (!cursors.TryGetValue(c.Name, out var cur)) throw new TsqlException($"A cursor with the name '{c.Name}' is not open.", 16917);
-                    if (cur.pos < cur.rows.Count)
-                    {
-                        var row = cur.rows[cur.pos];
-                        for (int k = 0; k < c.Into.Count && k < row.Length; k++) { var v = Lookup(f, c.Into[k]); v.Value = Conv(row[k], v.Type); }
-                        cursors[c.Name] = (cur.rows, cur.pos + 1); fetchStatus = 0;
-                    }
-                    else fetchStatus = -1;
-                    break;
-                }
-            case "close": cursors.Remove(c.Name); break;
-            case "deallocate": cursors.Remove(c.Name); f.CursorDefs.Remove(c.Name); break;
-        }
     }
 
     void Tran(string kind)
@@ -303,17 +243,6 @@ public sealed class Session : IDisposable
         if (t[0].Is("SET"))
         {
             if (t.Count > 2 && t[1].Is("NOCOUNT")) noCount = t[2].Is("ON");
-            if (t.Count > 3 && t[1].Is("IDENTITY_INSERT") && t[^1].Is("OFF"))
-            {
-                var name = t.GetRange(2, t.Count - 3).Last(x => x.IsName).Low;
-                Exec("SELECT dbo.tsql_reseed('" + name.Replace("'", "''") + "')");
-            }
-            return;
-        }
-        if (t[0].Is("DROP") && t.Count > 1 && t[1].Is("PROC", "PROCEDURE"))
-        {
-            foreach (var n in t.Skip(2).Where(x => x.IsName && !x.Is("IF", "EXISTS", "dbo")))
-                Exec("DELETE FROM dbo.tsql_procs WHERE name = '" + n.Low.Replace("'", "''") + "'");
             return;
         }
         var sql = Translator.Translate(t, f.TableVars);
@@ -437,7 +366,7 @@ public sealed class Session : IDisposable
         {
             if (p.StartsWith("@@"))
             {
-                int v = p switch { "@@rowcount" => lastRows, "@@trancount" => tranDepth, "@@fetch_status" => fetchStatus, _ => 0 };
+                int v = p switch { "@@rowcount" => lastRows, "@@trancount" => tranDepth, _ => 0 };
                 c.Parameters.Add(new NpgsqlParameter { Value = v, NpgsqlDbType = NpgsqlDbType.Integer });
             }
             else { var v = Lookup(f, p[1..]); c.Parameters.Add(Param(v.Type, v.Value)); }

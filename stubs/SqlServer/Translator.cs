@@ -357,10 +357,7 @@ public sealed class Translator
                     switch (k.Low)
                     {
                         case "identity": Put("scope_identity()"); break;
-                        case "spid": Put("pg_backend_pid()"); break;
-                        case "version": Put("'SQL Server stand-in on ' || version()"); break;
-                        case "servername": Put("'127.0.0.1'"); break;
-                        case "rowcount": case "trancount": case "fetch_status": case "error":
+                        case "rowcount": case "trancount":
                             if (PlPg) Put("0");
                             else { res.Params.Add("@@" + k.Low); Put("$" + res.Params.Count + "::integer"); }
                             break;
@@ -385,8 +382,6 @@ public sealed class Translator
             {
                 if (next.Op("(")) { int e = Match(t, i + 1); top = Sub(t, i + 2, e); i = e; }
                 else { top = Sub(t, i + 1, i + 2); i++; }
-                if (i + 1 < b && t[i + 1].Is("PERCENT")) { top = null; i++; }
-                if (i + 2 < b && t[i + 1].Is("WITH") && t[i + 2].Is("TIES")) i += 2;
                 continue;
             }
             if (w == "AS" && next != null && (next.Kind == K.Str || next.IsName) && !(i + 2 < b && t[i + 2].Op("(")))
@@ -431,7 +426,7 @@ public sealed class Translator
                             else Put("CAST(" + x + " AS " + ts.Pg(false) + ")");
                             i = e; continue;
                         }
-                    case "DATEADD": case "DATEDIFF": case "DATEPART": case "DATENAME":
+                    case "DATEADD": case "DATEDIFF": case "DATEPART":
                         {
                             var args = SplitCommas(t, i + 2, e);
                             Put(w.ToLowerInvariant() + "('" + t[args[0].a].Low + "'");
@@ -516,7 +511,6 @@ public sealed class Translator
                         code.Append("CREATE TEMP TABLE IF NOT EXISTS " + Q("@" + v.Name) + " (" + string.Join(", ", cols) + ");\nDELETE FROM " + Q("@" + v.Name) + ";\n");
                         continue;
                     }
-                    if (v.Cursor != null) throw new TsqlException("cursors are not supported in functions");
                     decl.Append(Q("@" + v.Name) + " " + v.Type.Pg(true) + ";\n");
                     if (v.Init != null) code.Append(Q("@" + v.Name) + " := " + Sub(v.Init, 0, v.Init.Count) + ";\n");
                 }
@@ -545,7 +539,6 @@ public sealed class Translator
                 PlStmt(wh.Body, decl, code, retTable);
                 code.Append("END LOOP;\n");
                 break;
-            case SBreak br: code.Append(br.Continue ? "CONTINUE;\n" : "EXIT;\n"); break;
             case SReturn r:
                 if (retTable != null) code.Append("RETURN QUERY SELECT * FROM " + Q("@" + retTable) + ";\nRETURN;\n");
                 else code.Append("RETURN " + (r.Expr == null ? "NULL" : Sub(r.Expr, 0, r.Expr.Count)) + ";\n");
@@ -557,8 +550,6 @@ public sealed class Translator
                     code.Append(tr.Statement(q.T).Text + ";\n");
                     break;
                 }
-            case SNoop: break;
-            case SRaise ra: code.Append("RAISE EXCEPTION '%', " + Sub(ra.Args[0], 0, ra.Args[0].Count) + ";\n"); break;
             default: throw new TsqlException("statement not supported in a function: " + s.GetType().Name);
         }
     }

@@ -2,7 +2,6 @@
 -- translated T-SQL finds them (run by the stand-in on its fresh database before the project's script).
 CREATE EXTENSION IF NOT EXISTS citext;
 CREATE SCHEMA IF NOT EXISTS dbo;
-CREATE SCHEMA IF NOT EXISTS sys;
 SET search_path = public;
 
 -- bit: boolean that takes 0/1 (SET flag = 1, DEFAULT ((0)), flag = 1, ISNULL(flag, 0) = 0)
@@ -46,16 +45,10 @@ CREATE FUNCTION iif(boolean, anycompatible, anycompatible) RETURNS anycompatible
 -- strings
 CREATE FUNCTION len(text) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT length(rtrim($1))';
 CREATE FUNCTION len(numeric) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT length($1::text)';
-CREATE FUNCTION datalength(text) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT octet_length($1)';
-CREATE FUNCTION datalength(bytea) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT octet_length($1)';
 CREATE FUNCTION charindex(text, text, integer DEFAULT 1) RETURNS integer LANGUAGE sql IMMUTABLE AS $$
   SELECT CASE WHEN coalesce($3, 1) <= 1 THEN strpos(lower($2), lower($1))
               ELSE coalesce(nullif(strpos(lower(substr($2, $3)), lower($1)), 0) + $3 - 1, 0) END $$;
 CREATE FUNCTION unicode(text) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT ascii($1)';
-CREATE FUNCTION replicate(text, integer) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT repeat($1, $2)';
-CREATE FUNCTION space(integer) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT repeat('' '', $1)';
-CREATE FUNCTION stuff(text, integer, integer, text) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT overlay($1 placing $4 from $2 for $3)';
-CREATE FUNCTION str(double precision, integer DEFAULT 10, integer DEFAULT 0) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT lpad(round($1::numeric, $3)::text, $2)';
 CREATE FUNCTION isnumeric(text) RETURNS integer LANGUAGE sql IMMUTABLE AS
   $$ SELECT CASE WHEN $1 ~ '^\s*[-+]?(\d+\.?\d*|\.\d+)([eE][-+]?\d+)?\s*$' THEN 1 ELSE 0 END $$;
 CREATE FUNCTION isnumeric(numeric) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT 1';
@@ -68,8 +61,6 @@ CREATE FUNCTION round(numeric, integer, integer) RETURNS numeric LANGUAGE sql IM
 CREATE FUNCTION getdate() RETURNS timestamp LANGUAGE sql STABLE AS $$
   SELECT date_trunc('second', t) + round(round((extract(microseconds FROM t)::numeric % 1000000) * 3 / 10000) * 10000 / 3) * interval '1 microsecond'
   FROM (SELECT localtimestamp AS t) x $$;
-CREATE FUNCTION getutcdate() RETURNS timestamp LANGUAGE sql STABLE AS $$ SELECT getdate() - (localtimestamp - (now() AT TIME ZONE 'UTC')) $$;
-CREATE FUNCTION sysdatetime() RETURNS timestamp LANGUAGE sql STABLE AS 'SELECT localtimestamp';
 CREATE FUNCTION tsql_part(text) RETURNS text LANGUAGE sql IMMUTABLE AS $$
   SELECT CASE lower($1) WHEN 'yy' THEN 'year' WHEN 'yyyy' THEN 'year' WHEN 'qq' THEN 'quarter' WHEN 'q' THEN 'quarter'
     WHEN 'mm' THEN 'month' WHEN 'm' THEN 'month' WHEN 'dy' THEN 'dayofyear' WHEN 'y' THEN 'dayofyear' WHEN 'dd' THEN 'day'
@@ -108,8 +99,6 @@ CREATE FUNCTION datepart(text, timestamp) RETURNS integer LANGUAGE sql IMMUTABLE
     WHEN 'millisecond' THEN floor(extract(milliseconds FROM $2))::integer % 1000
     ELSE floor(date_part(tsql_part($1), $2)) END)::integer $$;
 CREATE FUNCTION datepart(text, text) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT datepart($1, $2::timestamp)';
-CREATE FUNCTION datename(text, timestamp) RETURNS text LANGUAGE sql IMMUTABLE AS $$
-  SELECT CASE tsql_part($1) WHEN 'month' THEN to_char($2, 'FMMonth') WHEN 'weekday' THEN to_char($2, 'FMDay') ELSE datepart($1, $2)::text END $$;
 CREATE FUNCTION year(timestamp) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT date_part(''year'', $1)::integer';
 CREATE FUNCTION month(timestamp) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT date_part(''month'', $1)::integer';
 CREATE FUNCTION day(timestamp) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT date_part(''day'', $1)::integer';
@@ -145,24 +134,9 @@ CREATE FUNCTION dbo.tsql_todate(text, integer) RETURNS timestamp LANGUAGE sql IM
               ELSE $1::timestamp END $$;
 CREATE FUNCTION dbo.tsql_todate(timestamp, integer) RETURNS timestamp LANGUAGE sql IMMUTABLE AS 'SELECT $1';
 
--- identity, session, errors
+-- identity
 CREATE FUNCTION scope_identity() RETURNS numeric LANGUAGE plpgsql VOLATILE AS
   $$ BEGIN RETURN lastval(); EXCEPTION WHEN OTHERS THEN RETURN NULL; END $$;
-CREATE FUNCTION newid() RETURNS uuid LANGUAGE sql VOLATILE AS 'SELECT gen_random_uuid()';
-CREATE FUNCTION db_name() RETURNS text LANGUAGE sql STABLE AS 'SELECT upper(current_database())';
-CREATE FUNCTION suser_sname() RETURNS text LANGUAGE sql STABLE AS $$ SELECT 'sa'::text $$;
-CREATE FUNCTION user_name() RETURNS text LANGUAGE sql STABLE AS $$ SELECT 'dbo'::text $$;
-CREATE FUNCTION host_name() RETURNS text LANGUAGE sql STABLE AS $$ SELECT 'localhost'::text $$;
-CREATE FUNCTION error_message() RETURNS text LANGUAGE sql STABLE AS $$ SELECT current_setting('tsql.error_message', true) $$;
-CREATE FUNCTION error_number() RETURNS integer LANGUAGE sql STABLE AS 'SELECT 50000';
-CREATE FUNCTION dbo.tsql_reseed(tbl text) RETURNS void LANGUAGE plpgsql AS $$
-DECLARE col text; seq text;
-BEGIN
-  FOR col IN SELECT a.attname FROM pg_attribute a WHERE a.attrelid = tbl::regclass AND a.attidentity <> '' LOOP
-    seq := pg_get_serial_sequence(tbl, col);
-    EXECUTE format('SELECT setval(%L, coalesce((SELECT max(%I) FROM %s), 0) + 1, false)', seq, col, tbl);
-  END LOOP;
-END $$;
 
 -- catalog: stored procedures live as T-SQL source (the stand-in runs them), sysobjects, object_id, objectproperty
 CREATE TABLE dbo.tsql_procs (id serial, name text PRIMARY KEY, source text NOT NULL, created timestamp DEFAULT localtimestamp);
@@ -177,12 +151,6 @@ CREATE VIEW dbo.sysobjects AS
     FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace WHERE n.nspname = 'dbo' AND p.proname NOT LIKE 'tsql\_%'
   UNION ALL
   SELECT -id, name::citext, 'P'::citext, 'P'::citext, 1::smallint, 0, created FROM dbo.tsql_procs;
-CREATE VIEW sys.objects AS SELECT id AS object_id, name, type, 1 AS schema_id, 0 AS parent_object_id, crdate AS create_date FROM dbo.sysobjects;
-CREATE VIEW sys.tables AS SELECT * FROM sys.objects WHERE type = 'U';
-CREATE VIEW sys.views AS SELECT * FROM sys.objects WHERE type = 'V';
-CREATE VIEW sys.procedures AS SELECT * FROM sys.objects WHERE type = 'P';
-CREATE VIEW dbo.syscolumns AS SELECT a.attrelid::integer AS id, a.attname::citext AS name, a.attnum AS colid FROM pg_attribute a WHERE a.attnum > 0 AND NOT a.attisdropped;
-CREATE VIEW sys.columns AS SELECT id AS object_id, name, colid AS column_id FROM dbo.syscolumns;
 CREATE FUNCTION tsql_objname(text) RETURNS text LANGUAGE sql IMMUTABLE AS
   $$ SELECT lower(replace(replace(replace(regexp_replace($1, '^.*[.]', ''), '[', ''), ']', ''), '"', '')) $$;
 CREATE FUNCTION object_id(text, text DEFAULT NULL) RETURNS integer LANGUAGE sql STABLE AS $$
