@@ -9,17 +9,6 @@ using System.Text;
 using Npgsql;
 using SqlServerStub;
 
-if (args.Length > 0 && args[0] == "--translate")
-{   // prints the PostgreSQL that each statement of a T-SQL batch (stdin) becomes
-    foreach (var st in Parser.Parse(Console.In.ReadToEnd(), out var tvs))
-        Console.WriteLine(st switch
-        {
-            SQuery q => Translator.Translate(q.T, tvs).Text,
-            SCreateFunc f => Translator.CompileFunction(f.T, _ => new()),
-            _ => "-- " + st.GetType().Name
-        });
-    return;
-}
 string Env(string n, string d) => Environment.GetEnvironmentVariable(n) is { Length: > 0 } v ? v : d;
 string here = AppContext.BaseDirectory;
 string stubDir = Path.GetFullPath(Path.Combine(here, "..", "..", ".."));
@@ -46,7 +35,7 @@ using (var boot = new NpgsqlConnection(cs + ";Pooling=false"))
 {
     boot.Open();
     new NpgsqlCommand(File.ReadAllText(Path.Combine(here, "bootstrap.sql")), boot).ExecuteNonQuery();
-    using var names = new NpgsqlCommand("SELECT DISTINCT a.attname::text FROM pg_attribute a JOIN pg_class c ON c.oid = a.attrelid JOIN pg_namespace n ON n.oid = c.relnamespace WHERE n.nspname IN ('dbo', 'sys') AND a.attnum > 0", boot).ExecuteReader();
+    using var names = new NpgsqlCommand("SELECT DISTINCT a.attname::text FROM pg_attribute a JOIN pg_class c ON c.oid = a.attrelid JOIN pg_namespace n ON n.oid = c.relnamespace WHERE n.nspname = 'dbo' AND a.attnum > 0", boot).ExecuteReader();
     while (names.Read()) Translator.CatalogNames.Add(names.GetString(0));   // catalog views' columns
 }
 NpgsqlConnection.ClearAllPools();
