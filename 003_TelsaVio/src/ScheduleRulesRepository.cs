@@ -142,9 +142,11 @@ namespace TelsaVio
             Commit = c;
         }
 
+        /// <summary>
+        /// This constructor leaves _ctx unset, so DBContextSch creates a context on first use.
+        /// </summary>
         public ScheduleRulesRepository(string serial, string empnbr, string loginempnbr, string userid, bool c)
         {
-            _ctx = INFOHRDBDataContext.CreateContext();
             Serial = serial;
             UserID = userid;
             EmpNbr = empnbr;
@@ -216,13 +218,13 @@ namespace TelsaVio
 
         /// <summary>
         /// The rule text is appended verbatim after WHERE, so callers must pass valid SQL with
-        /// values already quoted. Uses _ctx directly.
+        /// values already quoted.
         /// </summary>
         public HRWORKSCHDRULE GetScheduleRule(string rule)
         {
             string sql = "";
             sql = "SELECT distinct * from HRWORKSCHDRULE where " + rule;
-            IEnumerable<HRWORKSCHDRULE> query = _ctx.ExecuteQuery<HRWORKSCHDRULE>(sql);
+            IEnumerable<HRWORKSCHDRULE> query = DBContextSch.ExecuteQuery<HRWORKSCHDRULE>(sql);
             if (query == null)
             {
                 return null;
