@@ -615,15 +615,16 @@ namespace TelsaVio
                     {
                         // check holidays
                         bool isweekend = Helpers.IsWeekEnd(Helpers.GetDate(dr["key"].ToString()));
+                        bool isholiday = false;
                         if (!isweekend)
                         {
-                            hrep.IsHoliday(Convert.ToDateTime(dr["key"]), empnbr);
+                            isholiday = hrep.IsHoliday(Convert.ToDateTime(dr["key"]), empnbr);
                         }
 
                         //if checkboxes are checked then continue w unchecked
                         if ((xW == false || (xW && isweekend == false)))
                         {
-                            if ((xH == false || (xH && isweekend == false)))
+                            if ((xH == false || (xH && isholiday == false)))
                             {
                                 dtb.ImportRow(dr);
                             }
@@ -635,7 +636,7 @@ namespace TelsaVio
                 {
                     DataView dttempv = new DataView(dtb);
                     dttempv.Sort = "key ASC";
-                    dtb = dv.ToTable();
+                    dtb = dttempv.ToTable();
 
                     // A negative hpd negates every day's hours so they carry its sign.
                     if (hpd < 0)

@@ -143,15 +143,11 @@ namespace TelsaVio
         }
 
         /// <summary>
-        /// This constructor leaves _ctx unset, so DBContextSch creates a context on first use.
+        /// Creates one context for the base repository and _ctx.
         /// </summary>
         public ScheduleRulesRepository(string serial, string empnbr, string loginempnbr, string userid, bool c)
+            : this(INFOHRDBDataContext.CreateContext(), serial, empnbr, loginempnbr, userid, c)
         {
-            Serial = serial;
-            UserID = userid;
-            EmpNbr = empnbr;
-            LoginEmpnbr = loginempnbr;
-            Commit = c;
         }
 
         /// <summary>

@@ -65,6 +65,10 @@ namespace TelsaVio.Tests
                 Assert.Equal(new object[] { 4, 6.0, Thu, 30.0, 32.0 },
                     new object[] { dt.Rows.Count, db.GetHoursForLastDate(dt), db.GetDateForLastDate(dt), db.GetTotal(dt), db.Details.TotalHours });
                 Assert.True(db.IsCorrectOverride(Emp, Mon, Thu, 30, false, false, true, true));
+                // Excluding holidays leaves out Wednesday (his province's) and Friday (everyone's); 20 of 24 hours cut Thursday.
+                dt = db.GetTableOfScheduledDays(Emp, Mon, Fri, true, false, 20, true, true);
+                Assert.Equal(new object[] { 3, Mon, Tue, Thu, 4.0, 20.0, 24.0 }, new object[] { dt.Rows.Count, dt.Rows[0]["key"], dt.Rows[1]["key"],
+                    db.GetDateForLastDate(dt), db.GetHoursForLastDate(dt), db.GetTotal(dt), db.Details.TotalHours });
                 string s = ScheduleDetailsRepository.ToExtendedString(Emp, "VAC", Mon, Thu, false, false, 30, true, true);
                 Assert.StartsWith("<h4>Request Details</h4><h5>User/System Actions</h5><ul>", s);
                 Assert.Contains("<b>System Total Hours:</b> 32</li><li><b>System Day Count:</b> 4</li><li><b>Overrode Hours:</b> 2</li>", s);

@@ -52,9 +52,9 @@ namespace TelsaVio.Tests
                 new ScheduleRulesRepository(ctx, "1", Boss.ToString(), Boss.ToString(), "sch1", true).AddScheduleRules(r);
                 id = r.WR_ID;
             }
-            using (var ctx = INFOHRDBDataContext.CreateContext())
+            // The repository built from session values has one context for its reads and its update.
+            using (var db = new ScheduleRulesRepository("1", Boss.ToString(), Boss.ToString(), "sch1", true))
             {
-                var db = new ScheduleRulesRepository(ctx, "1", Boss.ToString(), Boss.ToString(), "sch1", true);
                 Assert.Contains(db.GetScheduleRuless("1"), x => x.WR_ID == id);
                 var r = db.GetById(id);
                 r.WR_V_IGNOR_WKEND = true;
