@@ -1808,7 +1808,7 @@ namespace TelsaVio
             this.DeleteOnSubmit(att, false);
             this.SubmitChanges();
 
-            WorkTable.CopyRequest(id);
+            WorkTable.DeleteWrkRequests(att.RefeNo);
             WorkTable.SubmitChanges();
 
             return 1;

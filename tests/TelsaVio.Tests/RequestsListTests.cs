@@ -148,7 +148,8 @@ namespace TelsaVio.Tests
         {
             Employee(7050);
             int gone = Submit(New(7050, Wed, Thu)), kept = Submit(New(7050, Fri, Fri));
-            using (var repo = Repo(7050)) repo.DeleteRequest(gone);
+            // A request row removed outside the repository leaves its days behind.
+            Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ WHERE VT_REQID = {0}", gone);
             Assert.Equal("07-02=8 07-03=8", Days(gone));
             // Its two rows, and any rows of request number 0, which the clean-up's "IN (…, 0)" takes along.
             Assert.InRange(WRKRequestRepository.RunWorkTableCleanUp(7050), 2, int.MaxValue);

@@ -187,6 +187,9 @@ namespace TelsaVio.Tests
             int id = Submit(New(7023, Wed, Thu));
             using (var repo = Repo(7023)) Assert.Equal(1, repo.DeleteRequest(id));
             Assert.Null(Get(id));
+            // Its days go with it, so the same days can be requested again.
+            Assert.Equal("", Days(id));
+            Assert.Equal(0, RequestRepository.ValidateRequest(New(7023, Wed, Thu)).ObjectState);
         }
     }
 }
