@@ -160,10 +160,8 @@ namespace TelsaVio
             List<string> dates = new List<string>();
             if (start.HasValue && end.HasValue)
             {
-                // The end date is excluded; a period from the 1st to the 14th yields 13 dates. If
-                // end is before start, or either has a time part that never lines up with start,
-                // this loop does not end.
-                while (start.Value != end.Value)
+                // The end date is included; a period from the 1st to the 14th yields 14 dates.
+                while (start.Value <= end.Value)
                 {
                     dates.Add(start.Value.ToString("MMMM dd, yyyy"));
                     start = start.Value.AddDays(1);

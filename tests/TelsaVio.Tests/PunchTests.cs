@@ -127,7 +127,8 @@ namespace TelsaVio.Tests
                 Assert.Equal(new[] { s.ToString("d"), e.ToString("d"), "9" }, info.Take(3));
 
                 var u = new Util(ctx);
-                Assert.Equal(days.Take(13), u.GetPPDates(s.AddDays(3)));            // Util's list stops before the end date
+                Assert.Equal(days, u.GetPPDates(s.AddDays(3)));
+                Assert.Equal("May 14, 2088", days[13]);
                 Assert.Equal(new[] { s.ToString("d"), e.ToString("d"), "9" }, u.GetPayPeriodInfo(s));
             }
         }
