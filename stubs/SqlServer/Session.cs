@@ -492,7 +492,10 @@ public sealed class Session : IDisposable
             {
                 var d = v is string s7 ? decimal.Parse(s7.Trim(), NumberStyles.Float, inv) : v is bool b7 ? (b7 ? 1m : 0m) : Convert.ToDecimal(v, inv);
                 int comma = type.IndexOf(',');
-                return comma > 0 ? Math.Round(d, int.Parse(type[(comma + 1)..^1], inv)) : d;
+                if (comma < 0) return d;
+                // Rounded to the type's scale, and adding a zero of that scale gives the value s decimals (0 -> 0.00).
+                byte scale = byte.Parse(type[(comma + 1)..^1], inv);
+                return Math.Round(d, scale) + new decimal(0, 0, 0, false, scale);
             }
             return v is byte[] ? v : TokenWriter.Str(v);
         }

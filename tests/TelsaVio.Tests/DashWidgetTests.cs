@@ -41,6 +41,10 @@ namespace TelsaVio.Tests
                     object v = d.GetWidget(code);
                     Assert.Equal(e, code + "=" + (v is string ? v : Text(v)));
                 }
+            // No active employee in the department: the ratio keeps its two decimals.
+            using (var ctx = INFOHRDBDataContext.CreateContext())
+            using (var d = new DashboardItems(ctx, Ann, User, Serial, Boss, "ED_EMPNBR = -1", true, false))
+                Assert.Equal("0.00", d.GetWidget("SUP_TURNOVR_RATIO"));
         }
 
         [Fact]
