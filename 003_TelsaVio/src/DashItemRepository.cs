@@ -80,6 +80,7 @@ namespace TelsaVio
            
             try {
                 _ctx.HR_DASHBOARD_ITEMs.Attach(m);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, m);
             } catch (Exception) {}
             _ctx.SubmitChanges();
             return 1;
