@@ -84,6 +84,7 @@ namespace TelsaVio
 			{
 				m.DB_SERIAL = this.Serial;
 				_ctx.HR_DASHITEM_OVERRIDEs.Attach(m);
+				_ctx.Refresh(RefreshMode.KeepCurrentValues, m);
 			}
 			catch (Exception) { }
 			
