@@ -7,6 +7,7 @@ using System.Web;
 using BRADEZADataAccess;
 using System.Web.Security;
 using System.Data;
+using System.Data.Linq;
 using System.Data.Linq.SqlClient;
 
 namespace TelsaVio
@@ -99,7 +100,7 @@ namespace TelsaVio
         {
             var userEmail = GetAll().Where(e => e.EM_ADDRESS == em);
 
-            if (userEmail == null)
+            if (userEmail == null || userEmail.FirstOrDefault() == null)
             {
                 return null;
             };
@@ -294,6 +295,7 @@ namespace TelsaVio
                 // Attach throws when the entity is already tracked by _ctx. That case is ignored
                 // and the pending changes are still submitted.
                 _ctx.HR_EMAILs.Attach(e);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception ex) { }
             _ctx.SubmitChanges();
