@@ -118,6 +118,7 @@ namespace TelsaVio
         {
             DBUtility dBUtility = new DBUtility();
             HREMP emp = GetEmployeeById(empnbr);
+            if (emp == null) return null;
 
             emp.IsMyEmployee = IsInMyDepartmentSecurity(userid, empnbr);
             using (JobRepository repository = new JobRepository(true))
@@ -287,7 +288,7 @@ namespace TelsaVio
         public static bool IsInMyDepartmentSecurity(string userid, int empnbr)
         {
             string empnbrs = UsersRepository.GetEmployeeNumberInMyDepartmentSecurity(userid);
-            if (empnbrs.IndexOf(empnbr.ToString()) > -1) return true;
+            if (empnbrs.Split(',').Any(s => s.Trim().Trim('\'') == empnbr.ToString())) return true;
 
             return false;
         }
@@ -302,14 +303,15 @@ namespace TelsaVio
                 throw new Exception("Login User's email address is requried for this function call");
             DBUtility d = new DBUtility();
             sql = "SELECT DISTINCT VT_EMPNBR FROM HR_VACTIMEOFF_REQ WHERE (VT_DELFLAG IS NULL OR VT_DELFLAG = 0) AND (VT_SUPER = " + loginEmpnbr + " OR VT_SUPEREMAIL='" + (LoginUserEmail ?? "").Replace("'", "''") + "') AND VT_REQID IS NOT NULL";
-            sql += " AND VT_APPROVED IN (" + status + ") AND VT_EMPNBR NOT IN(" + deptemps + ")";
+            sql += " AND VT_APPROVED IN (" + status + ")";
+            if (deptemps.GetString() != "") sql += " AND VT_EMPNBR NOT IN(" + deptemps + ")";
             var reader = d.ExecuteReader(sql);
             foreach (System.Data.DataRow row in reader.Rows)
             {
                 empnbrs = empnbrs + "," + row["VT_EMPNBR"].ToString();
             }
             _log.Debug("employees submitted to me: " + empnbrs);
-            if (deptemps.GetString() == "") deptemps = empnbrs.Remove(0, 1).Trim();
+            if (deptemps.GetString() == "") deptemps = empnbrs.TrimStart(',').Trim();
             else deptemps += empnbrs;
             return deptemps;
         }
@@ -332,16 +334,18 @@ namespace TelsaVio
                     throw new Exception("Login User's email address is requried for this function call");
                 DBUtility d = new DBUtility();
                 sql = "SELECT DISTINCT VT_EMPNBR FROM HR_VACTIMEOFF_REQ WHERE (VT_DELFLAG IS NULL OR VT_DELFLAG = 0) AND (VT_SUPER = " + loginEmpnbr + " OR VT_SUPEREMAIL='" + (LoginUserEmail ?? "").Replace("'", "''") + "') AND VT_REQID IS NOT NULL";
-                sql += " AND VT_APPROVED IN ('SUBMITTED','RESUBMITTED','REJECTED','APP/FWD','') AND VT_EMPNBR NOT IN(" + empnbrs + ")";
+                sql += " AND VT_APPROVED IN ('SUBMITTED','RESUBMITTED','REJECTED','APP/FWD','')";
+                if (empnbrs.GetString() != "") sql += " AND VT_EMPNBR NOT IN(" + empnbrs + ")";
                 var reader = d.ExecuteReader(sql);
                 foreach (System.Data.DataRow row in reader.Rows)
                 {
                     empnbrs2 = empnbrs2 + "," + row["VT_EMPNBR"].ToString();
                 }
-                if (empnbrs.GetString() == "") empnbrs = empnbrs2.Remove(0, 1).Trim();
+                if (empnbrs.GetString() == "") empnbrs = empnbrs2.TrimStart(',').Trim();
                 else empnbrs += empnbrs2;
                 _log.Info("Employees not my department security but submitted to me: " + empnbrs2);
             }
+            if (empnbrs.GetString() == "") return new List<HREMP>();
             sql = "SELECT *,dbo.InitCap((select DF_NAME from HRDEPT where DF_NBR = ED_DEPTNO)) as ED_DEPTNO, " +
                   "(SELECT dbo.InitCap(Division_Name) FROM HR_DIVISION WHERE DIV=ED_DIV) AS ED_DIV " +
                   "FROM HREMP WHERE ED_EMPNBR IN(" + empnbrs + ") order by ED_SURNAME";
@@ -356,7 +360,7 @@ namespace TelsaVio
                 {
                     foreach (HREMP em in emplist)
                     {
-                        if (empnbrs2.IndexOf(em.ED_EMPNBR.ToString()) == -1)
+                        if (!empnbrs2.Split(',').Contains(em.ED_EMPNBR.ToString()))
                         {
                             em.SumOf = rrep.GetAllEmployeeSubmittedRequestCount(em.ED_EMPNBR, "SUBMITTED", isSuper, userid, loginEmpnbr, LoginUserEmail);
                             em.IsMyEmployee = true;

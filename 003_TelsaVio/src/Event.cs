@@ -221,7 +221,7 @@ namespace TelsaVio
             sSQL += " (SELECT SUM(VT_HRS) FROM hr_vactimeoff_req WHERE A.VT_EMPNBR = VT_EMPNBR AND A.VT_REASON = VT_REASON AND A.VT_FROM = VT_FROM AND A.VT_TO = VT_TO " + (approved ? " AND A.VT_APPROVED = 'APPROVED'" : "") + " AND (VT_DELFLAG = 0 or VT_DELFLAG is NULL)) <> 0 AND ";
 
             where += " AND (VT_DELFLAG = 0 or VT_DELFLAG is NULL) " + (approved ? " AND A.VT_APPROVED = 'APPROVED'" : "");
-            where += " AND VT_EMPNBR IN(" + EmployeeNumbers + ")";
+            where += " AND VT_EMPNBR IN(" + (EmployeeNumbers == "" ? "0" : EmployeeNumbers) + ")";
             sSQL += where + " ORDER BY VT_REQDATE DESC,VT_EMPNAME";
 
             List<HR_VACTIMEOFF_REQ> allreqs = Select(sSQL);
@@ -290,7 +290,7 @@ namespace TelsaVio
             sSQL += " (SELECT SUM(VT_HRS) FROM HR_VACTIMEOFF_REQ_WRK WHERE A.VT_EMPNBR = VT_EMPNBR AND A.VT_REASON = VT_REASON AND A.VT_DOR = VT_DOR  ) <> 0 AND ";
 
             where += " ";
-            where += " AND VT_EMPNBR IN(" + EmployeeNumbers + ")";
+            where += " AND VT_EMPNBR IN(" + (EmployeeNumbers == "" ? "0" : EmployeeNumbers) + ")";
             sSQL += where + " ORDER BY VT_DOR DESC";
             List<HR_VACTIMEOFF_REQ_WRK> allreqs = null;
             List<Event> rtx = new List<Event>();
@@ -355,7 +355,7 @@ namespace TelsaVio
             string sSQL = "select *,(SELECT SUM(AD_HRS) FROM HR_ATTENDANCE WHERE A.AD_EMPNBR = AD_EMPNBR AND A.AD_REASON = AD_REASON AND A.AD_DOA = AD_DOA ) AS AD_HRS from HR_ATTENDANCE A,HREMP WHERE A.AD_empnbr = ed_empnbr and ";
             sSQL += "(SELECT SUM(AD_HRS) FROM HR_ATTENDANCE WHERE A.AD_EMPNBR = AD_EMPNBR AND A.AD_REASON = AD_REASON AND A.AD_DOA = AD_DOA ) <> 0  AND ";
 
-            where += " AND AD_EMPNBR IN(" + EmployeeNumbers + ")";
+            where += " AND AD_EMPNBR IN(" + (EmployeeNumbers == "" ? "0" : EmployeeNumbers) + ")";
             sSQL += where + " ORDER BY AD_DOA,ED_SURNAME,ED_FNAME ";
 
             List<HR_ATTENDANCE> allreqs = null;

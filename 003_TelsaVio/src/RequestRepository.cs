@@ -1526,7 +1526,7 @@ namespace TelsaVio
                     emps = Helpers.IsNumeric(empnbr) ? empnbr : "0";
                 }
 
-                sWhr = sWhr + " AND VT_EMPNBR  IN(" + emps + ")";
+                sWhr = sWhr + " AND VT_EMPNBR  IN(" + (emps.GetString() == "" ? "0" : emps) + ")";
                 var T = R.GetRequests(sWhr, "VT_EMPNAME");
                 if (T == null) return null;
 

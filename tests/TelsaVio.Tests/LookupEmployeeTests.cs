@@ -120,6 +120,7 @@ namespace TelsaVio.Tests
                 Assert.Equal("Store Manager", mine[0].REASON_DESC);
                 Assert.True(mine.All(e => e.IsMyEmployee), "mine"); Assert.True(mine.All(e => e.SumOf == 0), "sum");
                 Assert.Empty(repo.GetMyEmployees("usrlists", withRequestOnly: true));
+                Assert.Empty(repo.GetMyEmployees("usrlnobody"));
 
                 var up = repo.GetEmployeeById(11132);
                 up.ED_SURNAME = "Delta";

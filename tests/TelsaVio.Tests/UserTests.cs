@@ -194,6 +194,7 @@ namespace TelsaVio.Tests
             Assert.Equal("11010,11012,11013", UsersRepository.GetEmployeeNumberInMyDepartmentSecurity("usrdsec"));
             Assert.True(EmployeeRepository.IsInMyDepartmentSecurity("usrdsec", 11012));
             Assert.False(EmployeeRepository.IsInMyDepartmentSecurity("usrdsec", 11011));
+            Assert.False(EmployeeRepository.IsInMyDepartmentSecurity("usrdsec", 1101));
             using (var ctx = Host.Ctx())
                 Assert.Equal("11010,11013", new EmployeeRepository(ctx).GetEmployeeEmpnbrList("usrdsec", "ED_EMPNBR IN (11013, 11010)"));
         }
@@ -208,6 +209,7 @@ namespace TelsaVio.Tests
             Assert.Equal("11010,11021", EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "boss@u11.test", "11010"));
             Assert.Equal("11010,11021,11022", EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "boss@u11.test", "11010", "ALL").Split(',').OrderBy(s => s).Aggregate((a, b) => a + "," + b));
             Assert.Throws<Exception>(() => EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "", "11010"));
+            Assert.Equal("11021", EmployeeRepository.GetEmployeeSubmittedToMeAndMyDepartmentSecurity("usrboss", 11020, "boss@u11.test", ""));
         }
 
         [Fact]
