@@ -50,7 +50,10 @@ namespace TelsaVio
                 xbal += Helpers.GetDouble(drEmp["ED_PVAC"]);
                 
                 // Get Taken From HR Attendance
-                xbal -= GetTakenByReason(xEmpnbr, "VAC",Convert.ToDateTime(drEmp["ED_EFDATE"]), Convert.ToDateTime(drEmp["ED_ETDATE"]));
+                if (Helpers.IsDateObject(drEmp["ED_EFDATE"]) && Helpers.IsDateObject(drEmp["ED_ETDATE"]))
+                {
+                    xbal -= GetTakenByReason(xEmpnbr, "VAC",Convert.ToDateTime(drEmp["ED_EFDATE"]), Convert.ToDateTime(drEmp["ED_ETDATE"]));
+                }
                 // Result is "balance|from|to"; for example 80 + 8 - 24 gives "64|" followed by
                 // both dates.
                 vacd = xbal + "|";
