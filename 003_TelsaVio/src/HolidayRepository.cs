@@ -5,6 +5,7 @@ using System.Web;
 using BRADEZADataAccess;
 using System.Web.UI;
 using System.Collections;
+using System.Data.Linq;
 
 namespace TelsaVio
 {
@@ -99,6 +100,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_HOLIDAYs.Attach(h);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, h);
             }
             catch (Exception)
             { 

@@ -80,6 +80,14 @@ namespace TelsaVio.Tests
             Assert.False(HolidayRepository.IsStatHoliday(Emp, d));
             using (var ctx = INFOHRDBDataContext.CreateContext())
             {
+                // a detached holiday, as a page posts it back, is written too
+                var db = new HolidayRepository(ctx, "1", Boss.ToString(), Boss.ToString(), "sch1", true);
+                db.UpdateHoliday(new HR_HOLIDAY { HL_ID = id, HL_NAME = "sch renamed", HL_DATE = d, HL_STATE = "ZZ" });
+            }
+            using (var ctx = INFOHRDBDataContext.CreateContext())
+                Assert.Equal("sch renamed", new HolidayRepository(ctx, "1", Boss.ToString(), Boss.ToString(), "sch1", true).GetHoliday(id).HL_NAME);
+            using (var ctx = INFOHRDBDataContext.CreateContext())
+            {
                 var db = new HolidayRepository(ctx, "1", Boss.ToString(), Boss.ToString(), "sch1", true);
                 db.DeleteHoliday(id);
                 Assert.Throws<PrimaryKeyNotFoundException>(() => db.GetHoliday(id));
