@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Data.Linq;
 using BRADEZADataAccess;
 using System.Linq;
 using System.Web;
@@ -175,6 +176,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HRENTHRs.Attach(ent);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, ent);
             }
             catch (Exception)
             {
