@@ -90,6 +90,7 @@ namespace TelsaVio
             try
             {
                 this._ctx.HR_MACHINE_NUMs.Attach(h);
+                this._ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, h);
             }
             catch (Exception ex) { }
 
@@ -114,7 +115,7 @@ namespace TelsaVio
 
         public bool IsMachine(string machine)
         {
-            return this.ToString().Contains(machine);
+            return this.ToString().Split(',').Contains(machine);
         }
 
         public override string ToString()
