@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Data.Linq;
 using BRADEZADataAccess;
 
 namespace TelsaVio
@@ -137,6 +138,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HRTABLs.Attach(r);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, r);
             }
             catch (Exception)
             {
