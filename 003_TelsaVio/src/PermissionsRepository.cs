@@ -180,12 +180,13 @@ namespace TelsaVio
         /// <param name="userid">user id to retrieve permissions for</param>
         public void InitializePermission(string userid)
         {
-            // The cache key is the same for every user id, so the first user asked for in a
-            // session decides the rights for later calls. Rights changed later are not seen until
+            // The cached rights are reloaded when a different user id is asked for in the
+            // session. Rights changed later are not seen until
             // this key is cleared. Needs a live HttpContext with session state.
-            if (HttpContext.Current.Session["Permissons"] == null)
+            if (HttpContext.Current.Session["Permissons"] == null || (HttpContext.Current.Session["PermissonsUser"] as string) != userid)
             {
                 HttpContext.Current.Session["Permissons"] = GetPermissionsByUser(userid);
+                HttpContext.Current.Session["PermissonsUser"] = userid;
             }
         }
         /// <summary>
@@ -292,11 +293,17 @@ namespace TelsaVio
             try
             {
                 // Attach throws when this context already tracks the entity, for example when it
-                // was loaded here. That is ignored so the tracked changes are still submitted.
+                // was loaded here. That is ignored so the tracked changes are still submitted; any
+                // other Attach failure is thrown. A detached row is refreshed so its changes are written.
                 _ctx.HR_SECURE_ACCESSes.Attach(e);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (System.Exception)
             {
+                if (_ctx.HR_SECURE_ACCESSes.GetOriginalEntityState(e) == null)
+                {
+                    throw;
+                }
             }
             _ctx.SubmitChanges();
 

@@ -160,8 +160,8 @@ namespace TelsaVio.Tests
                 Assert.True(repo.HasMaintainAccess("usrpclerk", "Setup"));
                 Assert.False(repo.HasReadAccess("usrpclerk", "Setup"));
                 Assert.False(repo.HasPermission("usrpclerk", "Nothing"));
-                // the session keeps the first user's rights
-                Assert.False(repo.HasReadAccess("usrpown", "Own"));
+                // the session holds the rights of the user asked for
+                Assert.True(repo.HasReadAccess("usrpown", "Own"));
                 HttpContext.Current.Session["Permissons"] = null;
                 Assert.True(repo.HasReadAccess("usrpown", "Own"));
 
