@@ -107,6 +107,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_PHOTOs.Attach(p);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, p);
             }
             catch (Exception)
             { 
