@@ -494,6 +494,8 @@ namespace TelsaVio
             this.ts = new Repository<HR_TIMESHEET>(this.context);
             HR_TIMESHEET old = this.ts.GetById(t.AD_ATT_ID);
             DateTime? dout = DateTime.Parse(t.AD_PUNCHIN.Value.ToString("MM/dd/yyyy") + " " + t.AD_PUNCHOUT.Value.ToShortTimeString());
+            if (dout.Value < t.AD_PUNCHIN.Value)
+                dout = dout.Value.AddDays(1);
             old.AD_PUNCHOUT = dout;
 
             ts = (dout.Value).Subtract(t.AD_PUNCHIN.Value);
@@ -526,10 +528,15 @@ namespace TelsaVio
                 old.AD_PUNCHIN = din.Value;
             if (dout != null)
             {
+                if (old.AD_PUNCHIN != null && dout.Value < old.AD_PUNCHIN.Value)
+                    dout = dout.Value.AddDays(1);
                 old.AD_PUNCHOUT = dout.Value;
-                tts = (dout.Value).Subtract((din.Value));
-                old.AD_HRS = Convert.ToDecimal(Math.Round(tts.TotalHours, 2));
-                old.AD_HRS_REQ = Convert.ToDecimal(Math.Round(tts.TotalHours, 2));
+                if (old.AD_PUNCHIN != null)
+                {
+                    tts = (dout.Value).Subtract((old.AD_PUNCHIN.Value));
+                    old.AD_HRS = Convert.ToDecimal(Math.Round(tts.TotalHours, 2));
+                    old.AD_HRS_REQ = Convert.ToDecimal(Math.Round(tts.TotalHours, 2));
+                }
             }
             
             old.AD_LDATE = DateTime.Now.Date;

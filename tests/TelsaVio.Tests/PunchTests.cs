@@ -64,6 +64,12 @@ namespace TelsaVio.Tests
             P().UpdatePunchData(new HR_TIMESHEET { AD_ATT_ID = open, AD_DOA = D.AddDays(1), AD_REASON = "A8RG", AD_PUNCHIN = D.AddHours(7), AD_PUNCHOUT = D.AddHours(9.25), AD_LUSER = "att2" });
             var moved = P().GetPunchOuts(D.AddDays(1), 8100, 8100).Single();
             Assert.Equal((D.AddDays(1).AddHours(7), 2.25m), (moved.AD_PUNCHIN.Value, moved.AD_HRS.Value));
+            // a punch-out after midnight ends on the next day; a punch-out alone keeps the stored punch-in
+            P().UpdatePunchOut(new HR_TIMESHEET { AD_ATT_ID = open, AD_PUNCHIN = D.AddDays(1).AddHours(22), AD_PUNCHOUT = D.AddHours(2), AD_LUSER = "att2" });
+            Assert.Equal(4m, P().GetPunchOuts(D.AddDays(1), 8100, 8100).Single().AD_HRS);
+            P().UpdatePunchData(new HR_TIMESHEET { AD_ATT_ID = open, AD_DOA = D.AddDays(1), AD_REASON = "A8RG", AD_PUNCHOUT = D.AddHours(3), AD_LUSER = "att2" });
+            moved = P().GetPunchOuts(D.AddDays(1), 8100, 8100).Single();
+            Assert.Equal((D.AddDays(2).AddHours(3), 20m), (moved.AD_PUNCHOUT.Value, moved.AD_HRS.Value));
 
             P().DeletePunchOut(moved);
             Assert.Empty(P().GetPunchOuts(D.AddDays(1), 8100, 8100));
