@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Data.Linq;
 using System.Linq.Expressions;
 using System.Web;
 using BRADEZADataAccess;
@@ -105,6 +106,7 @@ namespace TelsaVio
                 // Throws when the row is already tracked by _ctx. That case is ignored, and
                 // SubmitChanges still runs.
                 _ctx.HR_REQAUDITs.Attach(a);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, a);
             }
             catch ( Exception ex ) { }
             _ctx.SubmitChanges();
