@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using BRADEZADataAccess;
+using System.Data.Linq;
 using System.Linq;
 using System.Web;
 
@@ -465,6 +466,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_SCHEDULERs.Attach(sch);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, sch);
             }
             catch (Exception)
             {
