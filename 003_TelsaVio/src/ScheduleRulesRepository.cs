@@ -42,7 +42,7 @@ namespace TelsaVio
                     string[] wsc = this.WorkScheduleCodes;
                     foreach (string eded in wsc)
                     {
-                        if (emp.ED_EMP.ToUpper().Trim() == eded.Trim().ToUpper())
+                        if (eded.Trim() != "" && emp.ED_EMP.ToUpper().Trim() == eded.Trim().ToUpper())
                             return true;
                     }
                 }
