@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Transactions;
+using System.Data.Linq;
 using BRADEZADataAccess;
 
 namespace TelsaVio
@@ -98,6 +99,7 @@ namespace TelsaVio
                 // An entity this context already tracks makes Attach throw. That is ignored and
                 // its pending changes are submitted.
                 _ctx.HR_TEMPLATEs.Attach(e);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (System.Exception)
             {
