@@ -123,6 +123,7 @@ namespace TelsaVio
                 }
                 catch (Exception blank)
                 {
+                    return 0;
                 }
                 return 1;
             }
@@ -159,6 +160,7 @@ namespace TelsaVio
                }
                catch (Exception blank)
                {
+                   return 0;
                }
 
                return 1;
