@@ -265,7 +265,7 @@ namespace TelsaVio
 
                         if (org != "-EXE" && org_not_in.IndexOf("1=1") == -1)
                         {
-                            s4 += " ED_ORG IN (SELECT TB_KEY FROM HRTABL WHERE TB_NAME='EDOR' AND " + org_not_in + ") and ";
+                            s4 += " ED_ORG IN (SELECT TB_KEY FROM HRTABL WHERE TB_NAME='EDOR' AND " + (org_not_in == "" ? "1=1" : org_not_in) + ") and ";
                         }
 
                     }
