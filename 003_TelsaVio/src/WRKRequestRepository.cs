@@ -583,6 +583,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_VACTIMEOFF_REQ_WRKs.Attach(u);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, u);
             }
             catch (Exception)
             {
