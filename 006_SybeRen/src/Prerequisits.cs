@@ -149,6 +149,10 @@ namespace SybeRen
             {
                 HttpClient client = new HttpClient();
                 baseURl = baseURl.ToLower().Replace("/ihrwebdn", "/BRADEZATestApp");
+                if (baseURl.IndexOf("/BRADEZATestApp", StringComparison.OrdinalIgnoreCase) < 0)
+                {
+                    baseURl = baseURl.TrimEnd('/') + "/BRADEZATestApp";
+                }
                 client.BaseAddress = new Uri(baseURl);
                 client.DefaultRequestHeaders.Accept.Clear();
                 client.Timeout = TimeSpan.FromSeconds(60);
