@@ -108,6 +108,7 @@ namespace TelsaVio
                 // Attach throws when this context already tracks the entity or tracking is off.
                 // The exception is ignored so SubmitChanges still runs.
                 _ctx.HR_SECURE_ATTENDANCEs.Attach(e);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception)
             {
@@ -317,6 +318,7 @@ namespace TelsaVio
                 // Attach throws when this context already tracks the entity or tracking is off.
                 // The exception is ignored so SubmitChanges still runs.
                 _ctx.HR_CALREQTRACKINGs.Attach(e);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception)
             {

@@ -293,6 +293,7 @@ namespace TelsaVio
             try
             {
                 this._ctx.HR_DASHBOARD_RULEs.Attach(dr);
+                this._ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, dr);
             }
             catch (Exception ex) { }
             _ctx.SubmitChanges();

@@ -256,6 +256,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HREMPs.Attach(emp);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, emp);
             }
             catch (Exception)
             {

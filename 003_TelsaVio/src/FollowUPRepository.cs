@@ -146,6 +146,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_FOLLOW_UPs.Attach(fup);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, fup);
             }
             catch (Exception ex)
             {

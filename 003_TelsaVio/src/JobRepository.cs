@@ -100,6 +100,7 @@ namespace TelsaVio
                 // Attach registers the detached record so SubmitChanges can write it. An Attach
                 // exception is ignored and the submit still runs.
                 _ctx.HR_JOB_HISTORies.Attach(j);
+                _ctx.Refresh(RefreshMode.KeepCurrentValues, j);
             }
             catch (Exception ex)
             {

@@ -100,6 +100,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_MESSAGEs.Attach(m);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, m);
             }
             catch (Exception)
             {

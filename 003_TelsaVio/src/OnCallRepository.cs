@@ -189,6 +189,7 @@ namespace TelsaVio
                 // Attach failures are ignored, as in the other repositories, so changes this
                 // context already tracks still go out on submit.
                 _ctx.HR_ONCALL_HOURs.Attach(h);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, h);
             }
             catch (System.Exception)
             {

@@ -106,6 +106,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HRPARCOs.Attach(e);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception ex)
             {

@@ -1780,6 +1780,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_VACTIMEOFF_REQs.Attach(att);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, att);
             }
             catch (Exception E) { }
 

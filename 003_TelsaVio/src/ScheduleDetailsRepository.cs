@@ -137,7 +137,7 @@ namespace TelsaVio
         public int UpdateScheduleDetail(HR_SCHEDULER_DETAIL h)
         {
             // An attach failure is swallowed, and with Commit false nothing is written here.
-            try { _ctx.HR_SCHEDULER_DETAILs.Attach(h); }
+            try { _ctx.HR_SCHEDULER_DETAILs.Attach(h); _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, h); }
             catch (Exception) { }
 
             if (Commit) { _ctx.SubmitChanges(); }

@@ -250,6 +250,7 @@ namespace TelsaVio
                 // Any exception from Attach is ignored, and the changes pending in the context are
                 // still submitted.
                 _ctx.HRWORKSCHDRULEs.Attach(wsr);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, wsr);
             }
             catch (Exception)
             {

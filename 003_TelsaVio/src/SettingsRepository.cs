@@ -175,6 +175,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_SETTINGs.Attach(e);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception ex)
             {

@@ -392,7 +392,7 @@ namespace TelsaVio
         public int UpdateUser(HR_SECURE_BASIC u)
         {
 
-            try { this._ctx.HR_SECURE_BASICs.Attach(u); }
+            try { this._ctx.HR_SECURE_BASICs.Attach(u); this._ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, u); }
             catch (Exception) { }
             this._ctx.SubmitChanges();
             return 1;

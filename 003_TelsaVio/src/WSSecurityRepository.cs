@@ -139,6 +139,7 @@ namespace TelsaVio
             try
             {
                 _ctx.HR_WEBSERVSECURITies.Attach(e);
+                _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception ex)
             {
