@@ -1,4 +1,4 @@
-''' <summary>DBUtility's statement and procedure forms (issue 11: employees 11900-11999, department U19).</summary>
+''' <summary>DBUtility's statement and procedure forms (employees 11900-11999, department U19).</summary>
 Public Class DBUtilityTests
 
     Private ReadOnly db As New DBUtility(ConnectionString)

@@ -7,7 +7,7 @@ using static TelsaVio.Tests.RequestData;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Issue 7, jobs 10–13: the team calendar, the audit trail, the calendar invites and how a request shows (employees 7060–7069).</summary>
+    /// <summary>The team calendar, the audit trail, the calendar invites and how a request shows (employees 7060–7069).</summary>
     public class RequestCalendarTests
     {
         static readonly DateTime Wed = Monday.AddDays(2), Thu = Monday.AddDays(3), Fri = Monday.AddDays(4);

@@ -5,7 +5,7 @@ using static TelsaVio.Tests.RequestData;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Issue 7, job 1: a new request checked before it is saved (employees 7001–7009).</summary>
+    /// <summary>A new request checked before it is saved (employees 7001–7009).</summary>
     public class RequestCheckTests
     {
         public RequestCheckTests() { Host.SignIn("req7001", 7001); }

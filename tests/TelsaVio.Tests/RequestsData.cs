@@ -5,7 +5,7 @@ using BRADEZADataAccess;
 namespace TelsaVio.Tests
 {
     /// <summary>
-    /// Rows of issue 7's tests (employees 7000–7999, user ids "req…"), put in through the project's repositories.
+    /// Rows of the request tests (employees 7000–7999, user ids "req…"), put in through the project's repositories.
     /// The employees live in province "RQ", whose only holiday is Tuesday 2031-07-01; requests fall in 2031.
     /// </summary>
     static class RequestData

@@ -6,7 +6,7 @@ using static TelsaVio.Tests.RequestData;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Issue 7, jobs 5–6: the supervisor's inbox and counters, the checks before approval and a reset (employees 7030–7039).</summary>
+    /// <summary>The supervisor's inbox and counters, the checks before approval and a reset (employees 7030–7039).</summary>
     public class RequestInboxTests
     {
         static readonly DateTime Wed = Monday.AddDays(2), Thu = Monday.AddDays(3), Fri = Monday.AddDays(4);

@@ -8,7 +8,7 @@ using static TelsaVio.Tests.RequestData;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Issue 7, jobs 7–9: an employee's requests, the search, the reports and the work table's upkeep (employees 7040–7059).</summary>
+    /// <summary>An employee's requests, the search, the reports and the work table's upkeep (employees 7040–7059).</summary>
     public class RequestListTests
     {
         static readonly DateTime Wed = Monday.AddDays(2), Thu = Monday.AddDays(3), Fri = Monday.AddDays(4);

@@ -6,7 +6,7 @@ using static TelsaVio.Tests.RequestData;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Issue 7, jobs 2–4: a request submitted, edited and resubmitted, cancelled and deleted (employees 7010–7029).</summary>
+    /// <summary>A request submitted, edited and resubmitted, cancelled and deleted (employees 7010–7029).</summary>
     public class RequestSubmitTests
     {
         static readonly DateTime Wed = Monday.AddDays(2), Thu = Monday.AddDays(3), Fri = Monday.AddDays(4), Sun = Monday.AddDays(6);

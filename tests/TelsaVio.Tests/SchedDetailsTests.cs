@@ -6,7 +6,7 @@ using static TelsaVio.Tests.SchedSeed;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Jobs 1-4: the day-by-day schedule (HR_SCHEDULER_DETAIL) and a request laid over it.</summary>
+    /// <summary>The day-by-day schedule (HR_SCHEDULER_DETAIL) and a request laid over it.</summary>
     public class SchedDetailsTests
     {
         public SchedDetailsTests() { Host.SignIn("sch1", Boss); Ensure(); }

@@ -6,7 +6,7 @@ using static TelsaVio.Tests.SchedSeed;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Job 7: holidays of the employee's province and of none.</summary>
+    /// <summary>Holidays of the employee's province and of none.</summary>
     public class SchedHolidayTests
     {
         public SchedHolidayTests() { Host.SignIn("sch1", Boss, shownEmpnbr: Emp); Ensure(); }

@@ -6,7 +6,7 @@ using static TelsaVio.Tests.SchedSeed;
 namespace TelsaVio.Tests
 {
 #pragma warning disable 618
-    /// <summary>Job 6: a page adds, reads, changes and deletes schedules through one shared context.</summary>
+    /// <summary>A page adds, reads, changes and deletes schedules through one shared context.</summary>
     public class SchedMaintenanceTests
     {
         public SchedMaintenanceTests() { Host.SignIn("sch1", Boss); Ensure(); }

@@ -6,7 +6,7 @@ using static TelsaVio.Tests.SchedSeed;
 namespace TelsaVio.Tests
 {
 #pragma warning disable 618 // ScheduleRepository and HR_SCHEDULER are marked obsolete, yet pages still call them.
-    /// <summary>Job 5: the 4-week pattern schedule (HR_SCHEDULER).</summary>
+    /// <summary>The 4-week pattern schedule (HR_SCHEDULER).</summary>
     public class SchedPatternTests
     {
         public SchedPatternTests() { Host.SignIn("sch1", Boss); Ensure(); }

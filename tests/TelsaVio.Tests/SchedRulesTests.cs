@@ -5,7 +5,7 @@ using static TelsaVio.Tests.SchedSeed;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Job 8: work-schedule rules (HRWORKSCHDRULE) and the employee types that use work schedules.</summary>
+    /// <summary>Work-schedule rules (HRWORKSCHDRULE) and the employee types that use work schedules.</summary>
     public class SchedRulesTests
     {
         public SchedRulesTests() { Host.SignIn("sch1", Boss); Ensure(); }

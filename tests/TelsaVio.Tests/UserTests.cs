@@ -7,7 +7,7 @@ using Xunit;
 
 namespace TelsaVio.Tests
 {
-    /// <summary>Rows of issue 11's tests (employees 11000–11999, user ids "usr…"), put in through the project's repositories.</summary>
+    /// <summary>Rows of the user tests (employees 11000–11999, user ids "usr…"), put in through the project's repositories.</summary>
     static class UserData
     {
         public static HR_SECURE_BASIC User(string userid, int? empnbr, string name = null, bool ebased = false, string template = null)
