@@ -363,18 +363,18 @@ namespace TelsaVio
 
         public int DeleteAttendance(HR_ATTENDANCE at)
         {
-            bool flag = false;
+            bool deleted = false;
             try
             {
                 HR_ATTENDANCE e = GetById(at.AD_ATT_ID);
                 DeleteOnSubmit(e, false);
                 this.SubmitChanges();
-                flag = true;
+                deleted = true;
             }
             catch (Exception ex) { }
             try
             {
-                if (!flag)
+                if (!deleted)
                 {
                     _ctx.HR_ATTENDANCEs.Attach(at);
                     DeleteOnSubmit(at, false);

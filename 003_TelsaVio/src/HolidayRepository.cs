@@ -112,8 +112,8 @@ namespace TelsaVio
 
         public int DeleteHoliday(int id)
         {
-            HR_HOLIDAY user = GetById(id);
-            DeleteOnSubmit(user, false);
+            HR_HOLIDAY holiday = GetById(id);
+            DeleteOnSubmit(holiday, false);
             if (Commit)
                 SubmitChanges();
             return 1;

@@ -162,11 +162,11 @@ namespace TelsaVio
 
         public List<HR_ONCALL_HOUR> GetAllOnCallHours()
         {
-            IQueryable<HR_ONCALL_HOUR> machines = from m in GetAll()
+            IQueryable<HR_ONCALL_HOUR> onCallHours = from m in GetAll()
                                                  orderby m.CH_ID descending
                                                  select m;
 
-            return machines.ToList();
+            return onCallHours.ToList();
         }
 
 

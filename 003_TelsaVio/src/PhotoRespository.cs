@@ -120,8 +120,8 @@ namespace TelsaVio
 
         public int DeletePhoto(int id) 
         {
-            HR_PHOTO PT_PHOTO = GetById(id);
-            DeleteOnSubmit(PT_PHOTO, false);
+            HR_PHOTO photo = GetById(id);
+            DeleteOnSubmit(photo, false);
             SubmitChanges();
             return 1;
         }

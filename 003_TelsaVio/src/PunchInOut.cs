@@ -490,7 +490,7 @@ namespace TelsaVio
 
         public int UpdatePunchOut(HR_TIMESHEET t)
         {
-            TimeSpan ts;
+            TimeSpan duration;
             this.ts = new Repository<HR_TIMESHEET>(this.context);
             HR_TIMESHEET old = this.ts.GetById(t.AD_ATT_ID);
             DateTime? dout = DateTime.Parse(t.AD_PUNCHIN.Value.ToString("MM/dd/yyyy") + " " + t.AD_PUNCHOUT.Value.ToShortTimeString());
@@ -498,9 +498,9 @@ namespace TelsaVio
                 dout = dout.Value.AddDays(1);
             old.AD_PUNCHOUT = dout;
 
-            ts = (dout.Value).Subtract(t.AD_PUNCHIN.Value);
-            old.AD_HRS = Convert.ToDecimal(Math.Round(ts.TotalHours, 2));
-            old.AD_HRS_REQ = Convert.ToDecimal(Math.Round(ts.TotalHours, 2));
+            duration = (dout.Value).Subtract(t.AD_PUNCHIN.Value);
+            old.AD_HRS = Convert.ToDecimal(Math.Round(duration.TotalHours, 2));
+            old.AD_HRS_REQ = Convert.ToDecimal(Math.Round(duration.TotalHours, 2));
             old.AD_LDATE = DateTime.Now.Date;
             old.AD_LTIME = DateTime.Now.ToShortTimeString();
             old.AD_LUSER = t.AD_LUSER;

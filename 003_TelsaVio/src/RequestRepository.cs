@@ -683,7 +683,7 @@ namespace TelsaVio
             bool newRequest = true;
 
             bool isNeg = hours < 0 ? true : false;
-            double absDays = Math.Abs(hours.Value);
+            double absHours = Math.Abs(hours.Value);
 
             if (hasSchedule)
             {
@@ -2711,10 +2711,10 @@ namespace TelsaVio
             DataTable d = Helpers.ConvertDateArrayToTable(c);
             DateTime mind = Helpers.MinDate(d).Value;
             DateTime maxd = Helpers.MaxDate(d).Value;
-            System.Collections.ArrayList dt = new System.Collections.ArrayList();
+            System.Collections.ArrayList dates = new System.Collections.ArrayList();
             foreach (DateTime dte in c)
             {
-                dt.Add(dte);
+                dates.Add(dte);
             }
 
             bool b = false;
@@ -2732,7 +2732,7 @@ namespace TelsaVio
                             if (Helpers.FindADateWithinRange(hmind, hmaxd, dte))
                                 if (chrs == shrs)
                                 {
-                                    dt.Remove(dte);
+                                    dates.Remove(dte);
                                     b = true;
                                 }
                         }
@@ -2745,7 +2745,7 @@ namespace TelsaVio
                     if (Helpers.IsWeekEnd(dte))
                         if (chrs == shrs)
                         {
-                            dt.Remove(dte);
+                            dates.Remove(dte);
                             b = true;
                         }
                 }
@@ -2753,9 +2753,9 @@ namespace TelsaVio
 
             if (b)
             {
-                c = new DateTime[dt.Count];
+                c = new DateTime[dates.Count];
                 int i = 0;
-                foreach (DateTime dte in dt)
+                foreach (DateTime dte in dates)
                 {
                     c[i] = dte;
                     i++;

@@ -148,9 +148,9 @@ namespace TelsaVio
         public int DeleteScheduleDetail(int id)
         {
 
-            HR_SCHEDULER_DETAIL request = GetById(id);
+            HR_SCHEDULER_DETAIL detail = GetById(id);
 
-            DeleteOnSubmit(request, false);
+            DeleteOnSubmit(detail, false);
 
             if (Commit) { this.SubmitChanges(); }
 

@@ -40,9 +40,9 @@ namespace TelsaVio
                 if (emp != null)
                 {
                     string[] wsc = this.WorkScheduleCodes;
-                    foreach (string eded in wsc)
+                    foreach (string code in wsc)
                     {
-                        if (eded.Trim() != "" && emp.ED_EMP.ToUpper().Trim() == eded.Trim().ToUpper())
+                        if (code.Trim() != "" && emp.ED_EMP.ToUpper().Trim() == code.Trim().ToUpper())
                             return true;
                     }
                 }
@@ -261,8 +261,8 @@ namespace TelsaVio
 
         public int DeleteScheduleRules(int id)
         {
-            HRWORKSCHDRULE user = GetById(id);
-            DeleteOnSubmit(user, false);
+            HRWORKSCHDRULE rule = GetById(id);
+            DeleteOnSubmit(rule, false);
             SubmitChanges();
             return 1;
         }

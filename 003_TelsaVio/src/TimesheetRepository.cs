@@ -138,20 +138,20 @@ namespace TelsaVio
 
            public int DeleteTimesheet(HR_TIMESHEET ts)
            {
-               bool DoAttach = false;
+               bool deleted = false;
                try
                {
                    HR_TIMESHEET ts2 = this.GetById(ts.AD_ATT_ID);
                    this.DeleteOnSubmit(ts2,false);
                    this.SubmitChanges();
-                   DoAttach = true;
+                   deleted = true;
                }
                catch (Exception blank)
                {
                }
                try
                {
-                   if (!DoAttach)
+                   if (!deleted)
                    {
                        _ctx.HR_TIMESHEETs.Attach(ts);
                        this.DeleteOnSubmit(ts,false);

@@ -169,7 +169,7 @@ namespace TelsaVio
         {
             string q = null;
 
-            string dept = null, section = null, organization = null, org = null;
+            string dept = null, section = null, division = null, org = null;
             string adminby = null;
             string exemp = null, inempnbr = null;
             HR_SECURE_BASIC user;
@@ -190,7 +190,7 @@ namespace TelsaVio
 
                 string org_not_in = "";
                 DataTable dt = dbu.ExecuteReader(q);
-                string s4 = " (";
+                string clause = " (";
 
                 foreach (DataRow r in dt.Rows)
                 {
@@ -211,11 +211,11 @@ namespace TelsaVio
 
                     if (Helpers.GetString(r["PD_DIV"]) != "")
                     {
-                        organization = r["PD_DIV"].ToString();
+                        division = r["PD_DIV"].ToString();
                     }
                     else
                     {
-                        organization = "";
+                        division = "";
                     }
                     if (Helpers.GetString(r["PD_SECTION"]) != "")
                     {
@@ -251,11 +251,11 @@ namespace TelsaVio
 
                     if (dept == "ALL")
                     {
-                        s4 += " (1=1 and ";
+                        clause += " (1=1 and ";
                     }
                     else
                     {
-                        s4 += " (ED_DEPTNO='" + EscapeSql(dept) + "' and ";
+                        clause += " (ED_DEPTNO='" + EscapeSql(dept) + "' and ";
                     }
 
 
@@ -265,64 +265,64 @@ namespace TelsaVio
 
                         if (org != "-EXE" && org_not_in.IndexOf("1=1") == -1)
                         {
-                            s4 += " ED_ORG IN (SELECT TB_KEY FROM HRTABL WHERE TB_NAME='EDOR' AND " + (org_not_in == "" ? "1=1" : org_not_in) + ") and ";
+                            clause += " ED_ORG IN (SELECT TB_KEY FROM HRTABL WHERE TB_NAME='EDOR' AND " + (org_not_in == "" ? "1=1" : org_not_in) + ") and ";
                         }
 
                     }
                     else
                     {
-                        if (Helpers.GetString(org) == "") { s4 += " 1=1 and "; }
-                        else if (org.Length == 0) { s4 += " 1=1 and "; }
+                        if (Helpers.GetString(org) == "") { clause += " 1=1 and "; }
+                        else if (org.Length == 0) { clause += " 1=1 and "; }
                         else
                         {
-                            s4 += " ED_ORG='" + EscapeSql(org) + "' and ";
+                            clause += " ED_ORG='" + EscapeSql(org) + "' and ";
                         }
                     }
 
-                    if (Helpers.GetString(organization) == "") { s4 += " 1=1 and "; }
-                    else if (organization.Length == 0) { s4 += " 1=1 and "; }
+                    if (Helpers.GetString(division) == "") { clause += " 1=1 and "; }
+                    else if (division.Length == 0) { clause += " 1=1 and "; }
                     else
                     {
-                        s4 += " ED_DIV='" + EscapeSql(organization) + "' and ";
+                        clause += " ED_DIV='" + EscapeSql(division) + "' and ";
                     }
 
 
 
-                    if (Helpers.GetString(adminby) == "") { s4 += " 1=1 AND "; }
-                    else if (adminby.Length == 0) { s4 += " 1=1 and "; }
+                    if (Helpers.GetString(adminby) == "") { clause += " 1=1 AND "; }
+                    else if (adminby.Length == 0) { clause += " 1=1 and "; }
                     else
                     {
-                        s4 += " ED_ADMINBY='" + EscapeSql(adminby) + "' and ";
+                        clause += " ED_ADMINBY='" + EscapeSql(adminby) + "' and ";
                     }
 
 
-                    if (Helpers.GetString(exemp) == "") { s4 += " 1=1 and "; }
-                    else if (exemp.Length == 0) { s4 += " 1=1 and "; }
+                    if (Helpers.GetString(exemp) == "") { clause += " 1=1 and "; }
+                    else if (exemp.Length == 0) { clause += " 1=1 and "; }
                     else
                     {
-                        s4 += " (ED_EMPNBR NOT IN(" + exemp + ")) and ";
+                        clause += " (ED_EMPNBR NOT IN(" + exemp + ")) and ";
                     }
 
                     if (Helpers.GetString(section) == "")
                     {
                         if (inempnbr.Length > 0)
                         {
-                            s4 += " 1=1 OR (ED_EMPNBR IN (" + inempnbr + "))) or ";
+                            clause += " 1=1 OR (ED_EMPNBR IN (" + inempnbr + "))) or ";
                         }
                         else
                         {
-                            s4 += " 1=1) or ";
+                            clause += " 1=1) or ";
                         }
                     }
                     else if (section.Length == 0)
                     {
                         if (inempnbr.Length > 0)
                         {
-                            s4 += " 1=1 OR (ED_EMPNBR IN (" + inempnbr + "))) or ";
+                            clause += " 1=1 OR (ED_EMPNBR IN (" + inempnbr + "))) or ";
                         }
                         else
                         {
-                            s4 += " 1=1) or ";
+                            clause += " 1=1) or ";
                         }
                     }
                     else
@@ -330,18 +330,18 @@ namespace TelsaVio
 
                         if (inempnbr.Length > 0)
                         {
-                            s4 += " ED_SECTION='" + EscapeSql(section) + "' OR (ED_EMPNBR IN (" + inempnbr + "))) or ";
+                            clause += " ED_SECTION='" + EscapeSql(section) + "' OR (ED_EMPNBR IN (" + inempnbr + "))) or ";
                         }
                         else
                         {
-                            s4 += " ED_SECTION='" + EscapeSql(section) + "') or ";
+                            clause += " ED_SECTION='" + EscapeSql(section) + "') or ";
                         }
                     }
 
                 }
 
-                s4 += " 1=2 ) ";
-                return s4;
+                clause += " 1=2 ) ";
+                return clause;
 
             }
         }
@@ -351,12 +351,12 @@ namespace TelsaVio
 
         public string GetUserID(string email, int empnbr)
         {
-            HR_SECURE_BASIC t1 = GetUser(email, empnbr);
-            if (t1 == null)
+            HR_SECURE_BASIC user = GetUser(email, empnbr);
+            if (user == null)
             {
                 return "";
             }
-            return t1.USERID;
+            return user.USERID;
         }
         #endregion
 

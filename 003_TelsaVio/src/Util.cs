@@ -50,8 +50,8 @@ namespace TelsaVio
         public HR_JOB_HISTORY GetEmployeeJobById(int id)
         {
             jobhis = new Repository<HR_JOB_HISTORY>(context);
-            var emps = jobhis.GetAll().Where(e => e.JH_EMPNBR == id);
-            return emps.FirstOrDefault();
+            var jobs = jobhis.GetAll().Where(e => e.JH_EMPNBR == id);
+            return jobs.FirstOrDefault();
         }        
 
         public List<HR_PROJECT_CODE> GetAccounts()
@@ -100,11 +100,11 @@ namespace TelsaVio
             ts = new Repository<HR_TIMESHEET>(context);
             // Count always returns a value, so the result is the number of existing entries for
             // that day and reason plus one, e.g. two entries give 3.
-            int? test = ts.GetAll().Where(tt => tt.AD_EMPNBR == empnbr && tt.AD_TP == templateid && tt.AD_DOA == d.Date && tt.AD_REASON == reason).Count();
-            if (!test.HasValue)
+            int? count = ts.GetAll().Where(tt => tt.AD_EMPNBR == empnbr && tt.AD_TP == templateid && tt.AD_DOA == d.Date && tt.AD_REASON == reason).Count();
+            if (!count.HasValue)
                 return 1;
             else
-                return (int)test.Value + 1;
+                return count.Value + 1;
         }
 
         public List<HRTABL> GetTSTemplateReasons(int templateid)

@@ -479,7 +479,7 @@ namespace TelsaVio
                         if (chkexist) SubmitChanges();
 
                         bool insert = false;
-                        HR_VACTIMEOFF_REQ_WRK wr_xx = null;
+                        HR_VACTIMEOFF_REQ_WRK wrk = null;
 
                         for (; d1 <= d2; d1 = d1.AddDays(1))
                         {
@@ -499,9 +499,9 @@ namespace TelsaVio
                                     {
                                         if (hrs2 > 0)
                                         {
-                                            wr_xx = new HR_VACTIMEOFF_REQ_WRK();
-                                            AssignValues(r, wr_xx, d1, dlDt, hrs2);
-                                            AddWrkRequest(wr_xx);
+                                            wrk = new HR_VACTIMEOFF_REQ_WRK();
+                                            AssignValues(r, wrk, d1, dlDt, hrs2);
+                                            AddWrkRequest(wrk);
                                             i++;
                                         }
                                     }
@@ -510,9 +510,9 @@ namespace TelsaVio
                                 {
                                     if (!Exists(r.VT_EMPNBR.Value, r.VT_HRS, r.VT_REASON, d1))
                                     {
-                                        wr_xx = new HR_VACTIMEOFF_REQ_WRK();
-                                        AssignValues(r, wr_xx, d1, dlDt, 0);
-                                        AddWrkRequest(wr_xx);
+                                        wrk = new HR_VACTIMEOFF_REQ_WRK();
+                                        AssignValues(r, wrk, d1, dlDt, 0);
+                                        AddWrkRequest(wrk);
                                         i++;
                                     }
                                 }
