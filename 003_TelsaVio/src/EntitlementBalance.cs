@@ -128,7 +128,7 @@ namespace TelsaVio
             double totalearned = Helpers.GetDouble(dBUtility.ExecuteScalar(cQry));
             // The result is earned OT minus taken CT; for example 10 - 4 = 6, and it can go below
             // zero.
-            if (totalearned != 0) {outs += Convert.ToDouble(totalearned);}
+            if (totalearned != 0) {outs += totalearned;}
 
             //Apply comp. time taken
             cQry = "SELECT SUM(AD_HRS) AS SUMHOURS FROM HR_ATTENDANCE ";

@@ -54,7 +54,7 @@ namespace TelsaVio
             string castmethod = "ToArray";
             Type[] castTypes = new Type[] { source.ElementType };
             Expression result = Expression.Call(type, castmethod, castTypes, source.Expression);
-           return (IEnumerable)source.Provider.Execute<IEnumerable>(result);
+           return source.Provider.Execute<IEnumerable>(result);
         }
         public static IQueryable SkipExtension(this IQueryable source, int iSkip)
         {
@@ -65,7 +65,7 @@ namespace TelsaVio
             // For paging, apply Skip before Take. For example, page 3 of 10 is Skip(20) then
             // Take(10).
             Expression result = Expression.Call(type, skipmethod, skipTypes,source.Expression,Expression.Constant(iSkip));
-            return (IQueryable)source.Provider.CreateQuery(result);
+            return source.Provider.CreateQuery(result);
         }
         public static IQueryable TakeExtension(this IQueryable source, int iTake)
         {
@@ -74,7 +74,7 @@ namespace TelsaVio
             string takemethod = "Take";
             Type[] takeTypes = new Type[] { source.ElementType };
             Expression result = Expression.Call(type, takemethod, takeTypes, source.Expression, Expression.Constant(iTake));
-            return (IQueryable)source.Provider.CreateQuery(result);
+            return source.Provider.CreateQuery(result);
         }
     }
 }

@@ -37,7 +37,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "OK",
-                StatusCode = 0,
+                StatusCode = ObjectState.Unchanged,
                 Message = "OK",
                 MessageType = "",
                 MessageConfirm = false,
@@ -48,7 +48,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "Failed",
-                StatusCode = -1,
+                StatusCode = ObjectState.Detached,
                 Message = "Failed",
                 MessageType = "",
                 MessageConfirm = false
@@ -57,7 +57,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "xW",
-                StatusCode = 101,
+                StatusCode = ObjectState.HasWeekend,
                 Message = Csat,
                 MessageType = "W",
                 MessageConfirm = w,
@@ -67,7 +67,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "xH",
-                StatusCode = 102,
+                StatusCode = ObjectState.HasHoliday,
                 Message = Cph,
                 MessageType = "H",
                 MessageConfirm = h,
@@ -77,7 +77,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "D",
-                StatusCode = 103,
+                StatusCode = ObjectState.RequestExist,
                 Message = "This is a Duplicate Request.",
                 MessageType = "D",
                 MessageConfirm = false,
@@ -87,7 +87,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "DA",
-                StatusCode = 104,
+                StatusCode = ObjectState.APPROVED,
                 Message = "This is an approved Request.",
                 MessageType = "DA",
                 MessageConfirm = false,
@@ -100,7 +100,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "O",
-                StatusCode = 105,
+                StatusCode = ObjectState.Overlaps,
                 Message = "This is an overlapping Request.",
                 MessageType = "O",
                 MessageConfirm = true,
@@ -122,7 +122,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "FG",
-                StatusCode = 107,
+                StatusCode = ObjectState.Dateerror,
                 Message = "To Date must be greater than from date.",
                 MessageType = "Date",
                 MessageConfirm = false,
@@ -177,7 +177,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "SR",
-                StatusCode = 112,
+                StatusCode = ObjectState.NOSuperEmail,
                 Message = "Supervisor is required.",
                 MessageType = "Supervisor",
                 MessageConfirm = false,
@@ -187,7 +187,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "ZH",
-                StatusCode = 113,
+                StatusCode = ObjectState.ZeroHrs,
                 Message = "Zero hour request is not allowed.",
                 MessageType = "Hours",
                 MessageConfirm = false,
@@ -197,7 +197,7 @@ namespace TelsaVio
             strList.Add(new Messages()
             {
                 ErrorCode = "ZD",
-                StatusCode = 114,
+                StatusCode = ObjectState.HasNoWorkingDays,
                 Message = "You cannot make a 0 day request.",
                 MessageType = "Days",
                 MessageConfirm = false,

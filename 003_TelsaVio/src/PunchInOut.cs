@@ -504,7 +504,7 @@ namespace TelsaVio
             old.AD_LDATE = DateTime.Now.Date;
             old.AD_LTIME = DateTime.Now.ToShortTimeString();
             old.AD_LUSER = t.AD_LUSER;
-            old.AD_COMM = "Punched In: " + Convert.ToDateTime(old.AD_PUNCHIN.Value).ToShortTimeString() + "\nPunched out: " + Convert.ToDateTime(old.AD_PUNCHOUT.Value).ToShortTimeString();
+            old.AD_COMM = "Punched In: " + old.AD_PUNCHIN.Value.ToShortTimeString() + "\nPunched out: " + old.AD_PUNCHOUT.Value.ToShortTimeString();
             this.ts.SubmitChanges();
             return 1;
         }
@@ -544,7 +544,7 @@ namespace TelsaVio
             old.AD_LUSER = t.AD_LUSER;
             if (old.AD_PUNCHIN != null && old.AD_PUNCHOUT != null)
             {
-                old.AD_COMM = "Punched In: " + Convert.ToDateTime(old.AD_PUNCHIN.Value).ToShortTimeString() + "\nPunched out: " + Convert.ToDateTime(old.AD_PUNCHOUT.Value).ToShortTimeString();
+                old.AD_COMM = "Punched In: " + old.AD_PUNCHIN.Value.ToShortTimeString() + "\nPunched out: " + old.AD_PUNCHOUT.Value.ToShortTimeString();
             }
             this.ts.SubmitChanges();
             return 1;
@@ -562,7 +562,7 @@ namespace TelsaVio
         public int AddPunchInOut(HR_TIMESHEET t)
         {
             this.ts = new Repository<HR_TIMESHEET>(this.context);
-            t.AD_COMM = "Punched In: " + Convert.ToDateTime(t.AD_PUNCHIN.Value).ToShortTimeString() + "\nPunched out: " + Convert.ToDateTime(t.AD_PUNCHOUT.Value).ToShortTimeString();
+            t.AD_COMM = "Punched In: " + t.AD_PUNCHIN.Value.ToShortTimeString() + "\nPunched out: " + t.AD_PUNCHOUT.Value.ToShortTimeString();
             this.ts.InsertOnSubmit(t);
             this.ts.SubmitChanges();
             return 1;

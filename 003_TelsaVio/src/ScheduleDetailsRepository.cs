@@ -825,31 +825,31 @@ namespace TelsaVio
                                 {
                                     if (xW)
                                     {
-                                        strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
+                                        strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
                                     }
                                     else
                                     {
-                                        strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
+                                        strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
                                         hrs = hrs + dayhours;
                                         count++;
                                     }
                                 }   
-                                else if (hr.IsHoliday(Convert.ToDateTime(d1), empnbr, null, true))
+                                else if (hr.IsHoliday(d1, empnbr, null, true))
                                 {
                                     if (xH)
                                     {
-                                        strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
+                                        strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
                                     }
                                     else
                                     {
-                                        strLog = strLog + "<tr><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
+                                        strLog = strLog + "<tr><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
                                         count++;
                                         hrs = hrs + dayhours;
                                     }
                                 }
                                 else
                                 {
-                                    strLog = strLog + "<tr><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
+                                    strLog = strLog + "<tr><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(dayhours, 2) + " hours </td></tr>";
                                     count++;
                                     hrs = hrs + dayhours;
                                 }
@@ -868,35 +868,35 @@ namespace TelsaVio
                         int indercount = 1;
                         while (d1 <= d2)
                         {
-                            if (Helpers.IsWeekEnd(Convert.ToDateTime(d1)))
+                            if (Helpers.IsWeekEnd(d1))
                             {
                                 if (xW)
                                 {
-                                strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(Convert.ToDouble(hpd), 2) + " hours </td></tr>";
+                                strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(hpd, 2) + " hours </td></tr>";
                                 }
                                 else
                                 {
                                 hrs = hrs + hpd;
                                 count++;
-                                strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(Convert.ToDouble(hpd), 2) + " hours </td></tr>";
+                                strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(hpd, 2) + " hours </td></tr>";
                                 }
                             }
-                            else if (hr.IsHoliday(Convert.ToDateTime(d1), empnbr, null, true))
+                            else if (hr.IsHoliday(d1, empnbr, null, true))
                             {
                                 if (xH)
                                 {
-                                strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(Convert.ToDouble(hpd), 2) + " hours </td></tr>";
+                                strLog = strLog + "<tr style='text-decoration:line-through;color:red'><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(hpd, 2) + " hours </td></tr>";
                                 }
                                 else
                                 {
-                                    strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(Convert.ToDouble(hpd), 2) + " hours </td></tr>";
+                                    strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(hpd, 2) + " hours </td></tr>";
                                     count++;
                                     hrs = hrs + hpd;
                                 }
                             }
                             else
                             {
-                                strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + Convert.ToDateTime(d1).ToString("dddd") + "</td><td>" + Convert.ToDateTime(d1).ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(Convert.ToDouble(hpd), 2) + " hours </td></tr>";
+                                strLog = strLog + "<tr ><td>" + indercount + "</td><td>" + d1.ToString("dddd") + "</td><td>" + d1.ToString("MMMM dd, yyyy") + ":</td><td> " + Math.Round(hpd, 2) + " hours </td></tr>";
                                 count++;
                                 hrs = hrs + hpd;
                             }
