@@ -23,7 +23,7 @@ Public Class BRADEZAEmployee
     Private mPayPeriodID As Short
 
     Private hpd As Double
-    Private Job As Boolean
+    Private mJobMissing As Boolean
     Private mSupervisor1Name As String
 
 
@@ -239,7 +239,7 @@ Public Class BRADEZAEmployee
 
     '*******************************************************************************
     '
-    ' DESCRIPTION This routine is used to make current job mandatory - Ticket #16308
+    ' DESCRIPTION This routine is used to make current job mandatory
     '
     '
     '*******************************************************************************
@@ -339,7 +339,6 @@ Public Class BRADEZAEmployee
         ' and Nothing is returned.
         Dim sCmd As New OleDbCommand
         Dim sReturnValue As String = ""
-        Dim curjob As String
         SQLQ = "Select JH_DEPTNO from HR_JOB_HISTORY "
         SQLQ = SQLQ & " where  JH_EMPNBR =" & EmployeeNum
         SQLQ = SQLQ & " AND JH_POSITION_CONTROL = " & "'YES'"
@@ -550,7 +549,7 @@ Public Class BRADEZAEmployee
     '              input supervisor's EMPNBR(xEMPNBR)
     '
     '              this routine is to populate the email drop down list where all the managers
-    '              emailaddresses will be listed - Ticket #8279 Supporting JDE/ERP redesign 
+    '              emailaddresses will be listed
     '
     ' RETURNS:   SuperVisor's Lastname, Firstname
     '*******************************************************************************
@@ -708,7 +707,6 @@ Public Class BRADEZAEmployee
         ' found or an error occurs, and the last current row read wins.
         Dim sCmd As New OleDbCommand
         Dim rst As OleDbDataReader
-        Dim sUserId As String = ""
         Dim xSuperNo As Integer
 
         SQLQ = ""
@@ -843,7 +841,6 @@ Public Class BRADEZAEmployee
         Dim rst As OleDbDataReader
         Dim sRetDept As String = ""
         Dim iSuperNo As Integer = 0
-        Dim sDept As String
 
         SQLQ = "SELECT JH_REPTAU FROM HR_JOB_HISTORY "
         SQLQ = SQLQ & "WHERE JH_EMPNBR=" & EmployeeNum & " "
@@ -875,8 +872,7 @@ Public Class BRADEZAEmployee
                 End While
             End If
             mConnection.Close()
-            sDept = FindEmail(sRetDept)
-            Return sDept
+            Return FindEmail(sRetDept)
 
 
         Catch ex As Exception
@@ -901,7 +897,6 @@ Public Class BRADEZAEmployee
         ' Returns the e-mail address of the user who entered this employee's timesheet rows
         ' between the two dates. Errors give Nothing.
         Dim sCmd As New OleDbCommand
-        Dim sEmailAddress As String
         Dim sEntryUser As String = ""
 
         ' DISTINCT can return several entry users, but ExecuteScalar keeps only the first. The
@@ -924,8 +919,7 @@ Public Class BRADEZAEmployee
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 sEntryUser = sCmd.ExecuteScalar()
             End If
-            sEmailAddress = FindEmail(sEntryUser)
-            Return sEmailAddress
+            Return FindEmail(sEntryUser)
 
         Catch ex As Exception
 
@@ -947,10 +941,10 @@ Public Class BRADEZAEmployee
     '*******************************************************************************
     Property JobMissing() As Boolean
         Get
-            Return Job
+            Return mJobMissing
         End Get
         Set(ByVal value As Boolean)
-            Job = value
+            mJobMissing = value
         End Set
     End Property
     '***********************************************************************************************************

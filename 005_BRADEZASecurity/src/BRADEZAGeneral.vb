@@ -159,7 +159,7 @@ Public Class BRADEZAGeneral
     Public Function DateAddString(ByVal xDate) As String
 
         Dim mDDate As String = ""
-        Dim mMonth As String
+        Dim monthAbbrev As String
         Dim mDay As String
         Dim mMonDay As String
         Dim mYear As String
@@ -168,7 +168,7 @@ Public Class BRADEZAGeneral
         Thread.CurrentThread.CurrentCulture = mCulture
         Thread.CurrentThread.CurrentUICulture = mCulture
 
-        mMonth = Left(CStr(xDate), InStr(CStr(xDate), " ") - 1)
+        monthAbbrev = Left(CStr(xDate), InStr(CStr(xDate), " ") - 1)
         mDay = Mid(CStr(xDate), InStr(CStr(xDate), " ") + 1)
         mDay = Left(mDay, InStr(mDay, ",") - 1)
         mYear = Trim(Mid(CStr(xDate), InStr(CStr(xDate), ",") + 1))
@@ -189,7 +189,7 @@ Public Class BRADEZAGeneral
         ' as the input.
         For n As Integer = 1 To 12
             mMonParam(n) = Left(mMonParam(n), 3)
-            If mMonth = mMonParam(n) Then
+            If monthAbbrev = mMonParam(n) Then
                 Me.mMonth = n
             End If
         Next
