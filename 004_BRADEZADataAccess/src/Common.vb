@@ -797,7 +797,7 @@ Public Class DBUtility
                 cmd.Connection = conn
                 cmd.CommandText = sql
                 cmd.CommandType = CommandType.Text
-                retVal = CInt(cmd.ExecuteNonQuery())
+                retVal = cmd.ExecuteNonQuery()
             End Using
         End Using
         Return (retVal)
@@ -819,9 +819,9 @@ Public Class DBUtility
     End Function
 
     Public Function GetDataRow(ByVal sql As String) As DataRow
-        Dim rtnval As DataTable = ExecuteReader(sql)
-        If Not rtnval Is Nothing AndAlso rtnval.Rows.Count > 0 Then
-            Return rtnval.Rows(0)
+        Dim table As DataTable = ExecuteReader(sql)
+        If Not table Is Nothing AndAlso table.Rows.Count > 0 Then
+            Return table.Rows(0)
         End If
         Return Nothing
     End Function

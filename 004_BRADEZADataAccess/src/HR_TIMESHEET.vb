@@ -97,10 +97,10 @@ Public Class HR_TIMESHEET
             Try
                 ' Every read of REASON_DESC opens a new data context and runs a lookup. A grid
                 ' that shows this column for 200 rows runs 200 queries on each refresh.
-                Using globalDB As INFOHRDBDataContext = INFOHRDBDataContext.CreateContext
+                Using ctx As INFOHRDBDataContext = INFOHRDBDataContext.CreateContext
                     ' The code table is always "ADRE" here; AD_REASON_TABL is not consulted.
                     ' Whatever was stored in _rd before is overwritten on every read.
-                    _rd = Util.SafeString(globalDB.GetCodeDesc(Me.AD_REASON, "ADRE"))
+                    _rd = Util.SafeString(ctx.GetCodeDesc(Me.AD_REASON, "ADRE"))
                     ' IIf evaluates both arguments, so SafeString(AD_REASON) runs even when a
                     ' description was found. When the lookup gives an empty text, the raw reason
                     ' code is shown instead.

@@ -102,8 +102,8 @@ Public Class HR_TIMESHEET_SHORT
 	Public Property REASON_DESC As String
 		Get
 			Try
-				Using _TE As INFOHRDBDataContext = INFOHRDBDataContext.CreateContext
-					_rd = Util.SafeString(_TE.GetCodeDesc(AD_REASON, "ADRE"))
+				Using ctx As INFOHRDBDataContext = INFOHRDBDataContext.CreateContext
+					_rd = Util.SafeString(ctx.GetCodeDesc(AD_REASON, "ADRE"))
 					' An empty description falls back to the reason code, passed through
 					' Util.SafeString.
 					Return CType(IIf(_rd = "", Util.SafeString(AD_REASON), _rd), String)

@@ -512,10 +512,10 @@ Public Class HR_VACTIMEOFF_REQ
             Dim Html As String
             Dim img As String
             Dim txt As String
-            Dim ahref As String
+            Dim sitePath As String
             Try
 
-                ahref = CurrentPath
+                sitePath = CurrentPath
                 txt = ""
                 If SafeString(VT_EMPCOMM) <> "" Then
                     ' The text is HTML-encoded before the breaks are inserted, so only the
@@ -541,7 +541,7 @@ Public Class HR_VACTIMEOFF_REQ
                 End If
                 ' The icon and script are built even with no comment; the check below then
                 ' discards them.
-                img = "<img id='c" & VT_ID & "' src='" & ahref & "/images/comment2.ico' />" & qToolTip
+                img = "<img id='c" & VT_ID & "' src='" & sitePath & "/images/comment2.ico' />" & qToolTip
 
                 Html = img
                 If Not HasComment Then Html = ""
