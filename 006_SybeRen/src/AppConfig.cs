@@ -165,7 +165,7 @@ namespace SybeRen
 
         private XmlDocument loadConfigDoc(XmlDocument cfgDoc)
         {
-            if (Convert.ToInt32(this.ConfigType) == Convert.ToInt32(ConfigFileType.AppConfig))
+            if (this.ConfigType == Convert.ToInt32(ConfigFileType.AppConfig))
             {
                 // This is a relative name, resolved against the current directory; e.g. entry
                 // assembly "Updater" gives "Updater.exe.config".

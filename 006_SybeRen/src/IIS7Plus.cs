@@ -27,7 +27,7 @@ namespace SybeRen
         public static void ChangeAppPoolRuntime(string poolname, string version)
         {
             ServerManager manager = new ServerManager();
-            ApplicationPoolCollection pool = manager.ApplicationPools;
+            ApplicationPoolCollection pools = manager.ApplicationPools;
 
             bool blnApp = false;
 
@@ -39,12 +39,12 @@ namespace SybeRen
                     // the same application path both have their pools reset.
                     if (application.Path.ToUpper().EndsWith(poolname.ToUpper()))
                     {
-                        // Each setting indexes the pool collection by name, so all four edits land
-                        // on the same pool object for this application.
-                        pool[application.ApplicationPoolName].Enable32BitAppOnWin64 = true;
-                        pool[application.ApplicationPoolName].ManagedRuntimeVersion = version;
-                        pool[application.ApplicationPoolName].ProcessModel.IdentityType = ProcessModelIdentityType.NetworkService;
-                        pool[application.ApplicationPoolName].ManagedPipelineMode = ManagedPipelineMode.Classic;
+                        // Each setting indexes the pools collection by name, so all four edits land
+                        // on the same pools object for this application.
+                        pools[application.ApplicationPoolName].Enable32BitAppOnWin64 = true;
+                        pools[application.ApplicationPoolName].ManagedRuntimeVersion = version;
+                        pools[application.ApplicationPoolName].ProcessModel.IdentityType = ProcessModelIdentityType.NetworkService;
+                        pools[application.ApplicationPoolName].ManagedPipelineMode = ManagedPipelineMode.Classic;
                         blnApp = true;
                     }
                 }
@@ -201,7 +201,7 @@ namespace SybeRen
             {
                 foreach (Site site in serverManager.Sites)
                 {
-                    if (site.Name.ToLower() == strWebsitename.ToLower().ToString())
+                    if (site.Name.ToLower() == strWebsitename.ToLower())
                     {
                         blnReturn = true;
                         break;
@@ -395,7 +395,6 @@ namespace SybeRen
                 }
                 using (ServerManager sman = new ServerManager())
                 {
-                    SiteCollection sites = sman.Sites;
                     Site site = sman.Sites[siteName];
                     string bindingInformation = ipAddress + ":" + tcpPort + ":" + hostHeader;
                     if (site != null)
@@ -607,7 +606,7 @@ namespace SybeRen
                 {
                     foreach (Binding bind in site.Bindings)
                     {
-                        if (bind.BindingInformation.ToString().ToLower().IndexOf(hostname.ToLower()) > -1)
+                        if (bind.BindingInformation.ToLower().IndexOf(hostname.ToLower()) > -1)
                         {
                             return new string[] { site.Id.ToString(), site.Name };
                         }
@@ -932,29 +931,29 @@ namespace SybeRen
         {
             using (ServerManager manager = new ServerManager())
             {
-                ApplicationPool appDef = null;
+                ApplicationPool appPool = null;
                 // An indexer failure is treated as the pool not existing.
                 try
                 {
-                    appDef = manager.ApplicationPools[pool];
+                    appPool = manager.ApplicationPools[pool];
                 }
                 catch { }
 
-                if(appDef==null)
+                if(appPool==null)
                 {
                     manager.ApplicationPools.Add(pool);
-                    appDef = manager.ApplicationPools[pool];
+                    appPool = manager.ApplicationPools[pool];
                 }
-                appDef.ManagedRuntimeVersion = "v4.0";
+                appPool.ManagedRuntimeVersion = "v4.0";
                 if (integrated == false)
                 {
-                    appDef.ManagedPipelineMode = ManagedPipelineMode.Classic;
+                    appPool.ManagedPipelineMode = ManagedPipelineMode.Classic;
                 }
                 else
                 {
-                    appDef.ManagedPipelineMode = ManagedPipelineMode.Integrated;
+                    appPool.ManagedPipelineMode = ManagedPipelineMode.Integrated;
                 }
-               appDef.ProcessModel.IdentityType = ProcessModelIdentityType.NetworkService;
+               appPool.ProcessModel.IdentityType = ProcessModelIdentityType.NetworkService;
 
                 manager.CommitChanges();
 

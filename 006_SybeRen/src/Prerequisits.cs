@@ -50,8 +50,7 @@ namespace SybeRen
                 contentList.Add(DateTime.Now.ToString("MMMM dd, yyyy hh:mm:ss tt") + " Starting the install the BRADEZA Test App destfolderApi=" + destfolderApi + " AppFolder=" + AppFolder);
 
                 contentList.Add(DateTime.Now.ToString("MMMM dd, yyyy hh:mm:ss tt") + " URL=http://localhost/BRADEZATestApp");
-                var ret = Util.GetSiteNameAndId();
-                var websiteName = ret.Item2;
+                var websiteName = Util.GetSiteNameAndId().Item2;
                 contentList.Add(DateTime.Now.ToString("MMMM dd, yyyy hh:mm:ss tt") + " sitename=" + websiteName);
 
                 try
@@ -143,23 +142,23 @@ namespace SybeRen
             Util.WriteContent(contentList);
         }
 
-        private static Message CheckTestSite(string baseURl)
+        private static Message CheckTestSite(string siteUrl)
         {
             try
             {
                 HttpClient client = new HttpClient();
-                baseURl = baseURl.ToLower().Replace("/ihrwebdn", "/BRADEZATestApp");
-                if (baseURl.IndexOf("/BRADEZATestApp", StringComparison.OrdinalIgnoreCase) < 0)
+                siteUrl = siteUrl.ToLower().Replace("/ihrwebdn", "/BRADEZATestApp");
+                if (siteUrl.IndexOf("/BRADEZATestApp", StringComparison.OrdinalIgnoreCase) < 0)
                 {
-                    baseURl = baseURl.TrimEnd('/') + "/BRADEZATestApp";
+                    siteUrl = siteUrl.TrimEnd('/') + "/BRADEZATestApp";
                 }
-                client.BaseAddress = new Uri(baseURl);
+                client.BaseAddress = new Uri(siteUrl);
                 client.DefaultRequestHeaders.Accept.Clear();
                 client.Timeout = TimeSpan.FromSeconds(60);
                 //Define GET
                 client.DefaultRequestHeaders.Accept.Add(new MediaTypeWithQualityHeaderValue("application/json"));
                 Message result = null;
-                var response = client.GetAsync(baseURl + "/Home/TestApi").Result;
+                var response = client.GetAsync(siteUrl + "/Home/TestApi").Result;
                 if (response.IsSuccessStatusCode)
                 {
                     result = response.Content.ReadAsAsync<Message>().Result;
@@ -179,7 +178,6 @@ namespace SybeRen
             //base URL must not be included
             installationDir = installationDir.ToLower().Replace("\\ihrwebdn", "");
 
-            string strOSVersion = Environment.OSVersion.Version.ToString();
             var searcher = new System.Management.ManagementObjectSearcher("SELECT Caption FROM Win32_OperatingSystem");
             var strWMI_OSVersion = searcher.Get().Cast<System.Management.ManagementObject>()
                                           .Select(x => x.GetPropertyValue("Caption")).FirstOrDefault();
