@@ -78,10 +78,10 @@ Public Class SymCrypt
     ' Generates a new TripleDES key
     Public Shared Function CreateKey() As String
         ' Return a new key
-        Dim Cryptic As System.Security.Cryptography.TripleDESCryptoServiceProvider = _
+        Dim tripleDes As System.Security.Cryptography.TripleDESCryptoServiceProvider = _
         New System.Security.Cryptography.TripleDESCryptoServiceProvider
-        Cryptic.GenerateKey()
-        Return BytesToHexString(Cryptic.Key)
+        tripleDes.GenerateKey()
+        Return BytesToHexString(tripleDes.Key)
     End Function
 
     ' Convert a Byte() to a hex string
