@@ -210,25 +210,25 @@ public sealed class PayloadReader
             case 0x3B: { var v = BitConverter.ToSingle(b, Pos); Pos += 4; return (v, "real", ColType.Of(ColType.FltN, 4)); }
             case 0x3E: { var v = BitConverter.ToDouble(b, Pos); Pos += 8; return (v, "double precision", ColType.Of(ColType.FltN, 8)); }
             case 0x3D: { int d = Int(); uint tk = UInt(); return (TokenWriter.TdsToDateTime(d, tk), "timestamp", ColType.Of(ColType.DateTimeN, 8)); }
-            case 0x26: case 0x68: case 0x6D: case 0x6F: case 0x6E: case 0x24:
+            case ColType.IntN: case ColType.BitN: case ColType.FltN: case ColType.DateTimeN: case 0x6E: case ColType.Guid:
                 {
                     int max = Byte(); int len = Byte();
-                    string pg = t switch { 0x26 => max == 8 ? "bigint" : max == 1 ? "numeric(3,0)" : max == 2 ? "smallint" : "integer", 0x68 => "boolean", 0x6D => max == 4 ? "real" : "double precision", 0x6F => "timestamp", 0x6E => "numeric(19,4)", _ => "uuid" };
-                    var back = t switch { 0x68 => ColType.Of(ColType.BitN, 1), 0x6D => ColType.Of(ColType.FltN, max), 0x6F => ColType.Of(ColType.DateTimeN, 8), 0x6E => ColType.Of(ColType.DecN, 17, 19, 4), 0x24 => ColType.Of(ColType.Guid, 16), _ => ColType.Of(ColType.IntN, max) };
+                    string pg = t switch { ColType.IntN => max == 8 ? "bigint" : max == 1 ? "numeric(3,0)" : max == 2 ? "smallint" : "integer", ColType.BitN => "boolean", ColType.FltN => max == 4 ? "real" : "double precision", ColType.DateTimeN => "timestamp", 0x6E => "numeric(19,4)", _ => "uuid" };
+                    var back = t switch { ColType.BitN => ColType.Of(ColType.BitN, 1), ColType.FltN => ColType.Of(ColType.FltN, max), ColType.DateTimeN => ColType.Of(ColType.DateTimeN, 8), 0x6E => ColType.Of(ColType.DecN, 17, 19, 4), ColType.Guid => ColType.Of(ColType.Guid, 16), _ => ColType.Of(ColType.IntN, max) };
                     if (len == 0) return (null, pg, back);
                     object v = t switch
                     {
-                        0x26 => len == 1 ? Byte() : len == 2 ? (short)UShort() : len == 4 ? Int() : Long(),
-                        0x68 => Byte() != 0,
-                        0x6D => len == 4 ? BitConverter.ToSingle(Bytes(4)) : BitConverter.ToDouble(Bytes(8)),
-                        0x6F => len == 4 ? new DateTime(1900, 1, 1).AddDays(UShort()).AddMinutes(UShort()) : TokenWriter.TdsToDateTime(Int(), UInt()),
+                        ColType.IntN => len == 1 ? Byte() : len == 2 ? (short)UShort() : len == 4 ? Int() : Long(),
+                        ColType.BitN => Byte() != 0,
+                        ColType.FltN => len == 4 ? BitConverter.ToSingle(Bytes(4)) : BitConverter.ToDouble(Bytes(8)),
+                        ColType.DateTimeN => len == 4 ? new DateTime(1900, 1, 1).AddDays(UShort()).AddMinutes(UShort()) : TokenWriter.TdsToDateTime(Int(), UInt()),
                         0x6E => len == 4 ? Int() / 10000m : (((long)Int() << 32) | UInt()) / 10000m,
                         _ => new Guid(Bytes(16))
                     };
-                    if (t == 0x26 && len == 1) v = Convert.ToDecimal(v);
+                    if (t == ColType.IntN && len == 1) v = Convert.ToDecimal(v);
                     return (v, pg, back);
                 }
-            case 0x6A: case 0x6C:
+            case ColType.DecN: case 0x6C:
                 {
                     Byte(); byte prec = Byte(), scale = Byte(); int len = Byte();
                     string pg = "numeric(" + prec + "," + scale + ")";
@@ -259,17 +259,17 @@ public sealed class PayloadReader
                     if (t == 0x2B) { short off = (short)UShort(); d = d.AddMinutes(off); }
                     return (d, pg, back);
                 }
-            case 0xA7: case 0xAF: case 0xE7: case 0xEF:
+            case 0xA7: case 0xAF: case ColType.NVarChar: case 0xEF:
                 {
                     int max = UShort(); Bytes(5);
-                    bool uni = t == 0xE7 || t == 0xEF;
+                    bool uni = t == ColType.NVarChar || t == 0xEF;
                     var back = ColType.Of(ColType.NVarChar, max == 0xFFFF ? 0xFFFF : 8000);
                     byte[] data;
                     if (max == 0xFFFF) data = Plp();
                     else { int len = UShort(); data = len == 0xFFFF ? null : Bytes(len); }
                     return (data == null ? null : uni ? Encoding.Unicode.GetString(data) : Ansi.GetString(data), "citext", back);
                 }
-            case 0xA5: case 0xAD:
+            case ColType.VarBin: case 0xAD:
                 {
                     int max = UShort();
                     var back = ColType.Of(ColType.VarBin, max == 0xFFFF ? 0xFFFF : 8000);
