@@ -189,7 +189,7 @@ namespace TelsaVio.Tests
             Assert.Null(Get(id));
             // Its days go with it, so the same days can be requested again.
             Assert.Equal("", Days(id));
-            Assert.Equal(0, RequestRepository.ValidateRequest(New(7023, Wed, Thu)).ObjectState);
+            Assert.Equal(ObjectState.Unchanged, RequestRepository.ValidateRequest(New(7023, Wed, Thu)).ObjectState);
         }
     }
 }
