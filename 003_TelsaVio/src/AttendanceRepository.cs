@@ -381,7 +381,7 @@ namespace TelsaVio
                     this.SubmitChanges();
                 }
             }
-            catch (Exception ex) { }
+            catch (Exception ex) { return 0; }
             return 1;
 
         }
