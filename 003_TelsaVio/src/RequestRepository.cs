@@ -863,11 +863,8 @@ namespace TelsaVio
                 bool belongs = EmployeeRepository.IsInMyDepartmentSecurity(userid, empnbr);
 
 
-                if (HttpContext.Current.Session["Permissons"] == null || (HttpContext.Current.Session["PermissonsUser"] as string) != userid)
-                {
-                    HttpContext.Current.Session["Permissons"] = PermissionsRepository.GetPermissions(userid);
-                    HttpContext.Current.Session["PermissonsUser"] = userid;
-                }
+                using (PermissionsRepository p = new PermissionsRepository(true))
+                    p.InitializePermission(userid);
 
                 v = PermissionsRepository.HasReadPermission(userid, "ESS_Vacation_Req", (List<HR_SECURE_ACCESS>)HttpContext.Current.Session["Permissons"]);
                 t = PermissionsRepository.HasReadPermission(userid, "ESS_Time_Req", (List<HR_SECURE_ACCESS>)HttpContext.Current.Session["Permissons"]);
