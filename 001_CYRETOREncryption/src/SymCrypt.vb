@@ -66,7 +66,12 @@ Public Class SymCrypt
                 ' Read the decrypted bytes from the decrypting stream
                 ' and place them in a string.
                 Dim bytOut(bytIn.Length - 1) As Byte
-                Dim bytesRead As Integer = csDecrypt.Read(bytOut, 0, bytOut.Length)
+                Dim bytesRead As Integer = 0
+                Dim n As Integer = csDecrypt.Read(bytOut, 0, bytOut.Length)
+                Do While n > 0
+                    bytesRead += n
+                    n = csDecrypt.Read(bytOut, bytesRead, bytOut.Length - bytesRead)
+                Loop
 
                 ' Return the decrypted string
                 Return System.Text.Encoding.Unicode.GetString(bytOut, 0, bytesRead)
