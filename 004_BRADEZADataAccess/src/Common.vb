@@ -696,7 +696,7 @@ Public Class DBUtility
         Dim s As String = ""
         Dim key As String
         For Each key In p.Keys
-            If p(key).ToString().IndexOf(",") > -1 Then
+            If Convert.ToString(p(key)).IndexOf(",") > -1 Then
                 s &= key & ": " & p(key).ToString().Replace(",", ", ")
             Else
                 s &= key & ": " & p(key)

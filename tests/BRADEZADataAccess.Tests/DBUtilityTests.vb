@@ -43,6 +43,8 @@ Public Class DBUtilityTests
         Assert.Null(db.ExecuteSp(""))
         Dim ex = Assert.Throws(Of Exception)(Function() db.ExecuteSp("dbo.NoSuchProcedure", New Hashtable From {{"@UserID", "usrdbu"}}, rtnval, status))
         Assert.StartsWith(" Error in SP dbo.NoSuchProcedure Paramerter: @UserID: usrdbu - ", ex.Message)
+        ex = Assert.Throws(Of Exception)(Function() db.ExecuteSp("dbo.NoSuchProcedure", New Hashtable From {{"@UserID", Nothing}}, rtnval, status))
+        Assert.StartsWith(" Error in SP dbo.NoSuchProcedure Paramerter: @UserID:  - ", ex.Message)
     End Sub
 
 End Class
