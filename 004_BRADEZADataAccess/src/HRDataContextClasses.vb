@@ -125,7 +125,7 @@ Public Class HR_SECURE_ACCESS
 			If (String.Equals(Me._FUNCTION, value) = false) Then
 				Me.SendPropertyChanging
 				Me._FUNCTION = value
-				Me.SendPropertyChanged("[FUNCTION]")
+				Me.SendPropertyChanged("FUNCTION")
 			End If
 		End Set
 	End Property
