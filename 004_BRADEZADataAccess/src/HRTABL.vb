@@ -64,7 +64,7 @@ Public Class HRTABL
     Public ReadOnly Property IsActive() As Boolean
         Get
             Try
-                Return TB_INACTIVE.Value
+                Return Not TB_INACTIVE.Value
             Catch ex As Exception
                 Return False
             End Try

@@ -23,6 +23,7 @@ namespace TelsaVio.Tests
                 var sick = repo.GetReason("U1RSICK", "ADRE");
                 Assert.Equal("U1 SICK DAY", sick.TB_DESC);
                 Assert.True(sick.TB_ABSENCE.Value);
+                Assert.True(sick.IsActive);
                 Assert.Equal("U1 SICK DAY", sick.ReasonDescription);
                 Assert.Null(repo.GetReason("U1RSICK", "U1TB"));
                 repo.AddReason(new HRTABL { TB_NAME = "U1TB", TB_KEY = "U1RB", TB_DESC = "U1 B" });
