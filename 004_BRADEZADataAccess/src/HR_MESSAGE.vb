@@ -29,16 +29,16 @@ Public Class HR_MESSAGE
             Try
                 ' String fields that are Nothing concatenate as empty text.
                 _message = ""
-                _message = "From: " & EM_FROM & "<br>"
-                _message = _message & "To Address List : " & EM_TO_ADDRESS_LIST & "<br>"
-                _message = _message & "CC List : " & EM_CC_ADDRESS_LIST & "<br>"
+                _message = "From: " & System.Web.HttpUtility.HtmlEncode(EM_FROM) & "<br>"
+                _message = _message & "To Address List : " & System.Web.HttpUtility.HtmlEncode(EM_TO_ADDRESS_LIST) & "<br>"
+                _message = _message & "CC List : " & System.Web.HttpUtility.HtmlEncode(EM_CC_ADDRESS_LIST) & "<br>"
                 _message = _message & "Employee Number: " & EM_EMPNBR & " Supervisor Employee Number " & EM_SUPEREMPNBR & "<br>"
-                _message = _message & "Source of Email " & EM_SOURCE & " Message RefeNo: " & EM_REFENO & "<br>"
-                _message = _message & "Email Subject: " & EM_SUBJECT
-                _message = _message & "Message: " & EM_MESSAGE
-                ' If EM_LDATE is Nothing, .Value throws and the Catch returns "" for the whole
-                ' summary, not just this line. The date is formatted with the current culture.
-                _message = _message & "Initiated By: " & EM_LUSER & " at " & EM_LDATE.Value & " " & EM_LTIME
+                _message = _message & "Source of Email " & System.Web.HttpUtility.HtmlEncode(EM_SOURCE) & " Message RefeNo: " & EM_REFENO & "<br>"
+                _message = _message & "Email Subject: " & System.Web.HttpUtility.HtmlEncode(EM_SUBJECT) & "<br>"
+                _message = _message & "Message: " & System.Web.HttpUtility.HtmlEncode(EM_MESSAGE) & "<br>"
+                ' If EM_LDATE is Nothing, the date is left blank on this line. The date is
+                ' formatted with the current culture.
+                _message = _message & "Initiated By: " & System.Web.HttpUtility.HtmlEncode(EM_LUSER) & " at " & If(EM_LDATE.HasValue, CStr(EM_LDATE.Value), "") & " " & System.Web.HttpUtility.HtmlEncode(EM_LTIME)
                 Return _message
             Catch ex As Exception
                 Return ""

@@ -207,9 +207,10 @@ namespace TelsaVio.Tests
                 Assert.Equal(2, repo.GetMessageByRefeNo(1117001).Count);
                 Assert.Empty(repo.GetMessageByRefeNo(1117999));
                 Assert.StartsWith("From: a@u11.test<br>To Address List : b@u11.test<br>CC List : <br>Employee Number: 11170 Supervisor Employee Number 11171<br>"
-                    + "Source of Email REQ Message RefeNo: 1117001<br>Email Subject: HiMessage: BodyInitiated By: usrmsg at ", m.EntireMessage);
+                    + "Source of Email REQ Message RefeNo: 1117001<br>Email Subject: Hi<br>Message: Body<br>Initiated By: usrmsg at ", m.EntireMessage);
                 Assert.EndsWith(" 10:00", m.EntireMessage);
-                Assert.Equal("", new HR_MESSAGE { EM_FROM = "x" }.EntireMessage);
+                Assert.EndsWith("<br>Initiated By:  at  ", new HR_MESSAGE { EM_FROM = "x" }.EntireMessage);
+                Assert.StartsWith("From: &lt;b&gt;x&lt;/b&gt;<br>", new HR_MESSAGE { EM_FROM = "<b>x</b>" }.EntireMessage);
 
                 m.EM_SUBJECT = "Changed";
                 repo.UpdateMessage(m);
