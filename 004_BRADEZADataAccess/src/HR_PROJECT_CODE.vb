@@ -24,7 +24,7 @@ Public Class HR_PROJECT_CODE
     ''' Storage makes LINQ to SQL fill _COMPNO directly when loading rows, bypassing this
     ''' setter, so logic added to the setters does not run on rows read from the database.
     ''' </summary>
-    <Column(Storage:="_COMPNO", DbType:="VarChar(3)")>
+    <Column(Storage:="_COMPNO", DbType:="VarChar(3)", IsPrimaryKey:=True)>
     Public Property COMPNO() As String
         Get
             Return Me._COMPNO
@@ -41,7 +41,7 @@ Public Class HR_PROJECT_CODE
     ''' The setters do not check the DbType lengths, so an over-length value is accepted here
     ''' and only fails when the database writes it.
     ''' </summary>
-    <Column(Storage:="_PROJECT_CODE", DbType:="VarChar(30)")>
+    <Column(Storage:="_PROJECT_CODE", DbType:="VarChar(30)", IsPrimaryKey:=True)>
     Public Property PROJECT_CODE() As String
         Get
             Return Me._PROJECT_CODE
