@@ -526,7 +526,7 @@ Public Class HR_VACTIMEOFF_REQ
                 If SafeString(VT_SUPERCOMM) <> "" Then
                     ' The separator is added only when employee text is already present, so a
                     ' supervisor-only comment has no leading separator.
-                    txt = txt & IIf(txt.Trim().Length > 0, "<br>----------------<br><br>", "") & System.Web.HttpUtility.HtmlEncode(VT_SUPERCOMM).Replace(vbCrLf, " < br > ")
+                    txt = txt & IIf(txt.Trim().Length > 0, "<br>----------------<br><br>", "") & System.Web.HttpUtility.HtmlEncode(VT_SUPERCOMM).Replace(vbCrLf, "<br>")
                     HasComment = True
                 End If
 
