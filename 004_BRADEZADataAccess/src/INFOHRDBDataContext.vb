@@ -12,7 +12,7 @@ Imports System.Web.HttpContext
 Partial Public Class INFOHRDBDataContext
     Inherits System.Data.Linq.DataContext
 
-    Private Shared _dbctx As INFOHRDBDataContext
+    <ThreadStatic()> Private Shared _dbctx As INFOHRDBDataContext
 
 #Region "Constructors"
     Public Sub New()
@@ -88,11 +88,20 @@ Partial Public Class INFOHRDBDataContext
     End Function
 
     ''' <summary>
-    ''' The shared instance is built on the first call; later ConnectionString changes don't reach
-    ''' it. CreateContext builds a new instance on every call.
+    ''' One instance per web request (per thread outside a request) is built on the first call there;
+    ''' later ConnectionString changes don't reach it. CreateContext builds a new instance on every call.
     ''' </summary>
     Public Shared Function GetContext() As INFOHRDBDataContext
 
+        Dim ctx As System.Web.HttpContext = WebContext
+        If ctx IsNot Nothing Then
+            Dim reqCtx As INFOHRDBDataContext = TryCast(ctx.Items("INFOHRDBDataContext"), INFOHRDBDataContext)
+            If reqCtx Is Nothing Then
+                reqCtx = New INFOHRDBDataContext(ConnectionString)
+                ctx.Items("INFOHRDBDataContext") = reqCtx
+            End If
+            Return reqCtx
+        End If
         If _dbctx Is Nothing Then
             _dbctx = New INFOHRDBDataContext(ConnectionString)
         End If
