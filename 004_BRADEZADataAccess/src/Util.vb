@@ -92,9 +92,8 @@ Public Class Util
                 End If
                 Return String.Format("{0}{1}", webProtocal, url)
             Catch ex As Exception
-
+                Throw New InvalidOperationException("Unable to build the application base path from the request address and the ApplicationRoot setting.", ex)
             End Try
-            Return ""
         End Get
     End Property
 
