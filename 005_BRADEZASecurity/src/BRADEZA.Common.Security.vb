@@ -18,6 +18,7 @@ Public Class BRADEZASecurity
             EncryptPassword = ValueEnc
         Catch ex As Exception
             EncryptPassword = ValueEnc
+            Throw
         End Try
     End Function
     Public Function DecryptPassword(ByVal Value As String) As String
@@ -38,6 +39,7 @@ Public Class BRADEZASecurity
             End If
         Catch ex As Exception
             DecryptPassword = Value
+            Throw
         End Try
     End Function
     Public Function EncryptPasswordMultiLang(ByVal Value As String) As String
@@ -64,6 +66,7 @@ Public Class BRADEZASecurity
             EncryptPasswordMultiLang = Value
         Catch ex As Exception
             EncryptPasswordMultiLang = Value
+            Throw
         End Try
     End Function
     Public Function DecryptPasswordMultiLang(ByVal Value As String) As String

@@ -6,6 +6,7 @@ Public Class PasswordScrambleTests
         Dim stored As String = s.EncryptPassword("Secret42")
         Assert.Equal(Chr(Asc("S"c) + 80), stored.Chars(0))
         Assert.Equal("Secret42", s.DecryptPassword(stored))
+        Assert.Throws(Of ArgumentException)(Function() s.EncryptPassword("pé"))
     End Sub
 
     <Fact>
