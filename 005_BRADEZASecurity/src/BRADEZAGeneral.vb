@@ -337,9 +337,9 @@ Public Class BRADEZAGeneral
         ' Open throws if the connection is already open; the Finally closes it so the next
         ' call can open it again.
         mConnection.Open()
-        xCommand.ExecuteScalar()
 
         Try
+            xCommand.ExecuteScalar()
             ' No matching row or a NULL name leaves the result as "".
             If xCommand.ExecuteScalar() IsNot Nothing AndAlso Not xCommand.ExecuteScalar() Is DBNull.Value Then
                 mReturnName = xCommand.ExecuteScalar.ToString()
