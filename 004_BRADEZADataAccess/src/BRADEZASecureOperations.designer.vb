@@ -43,7 +43,7 @@ Public Class HR_SECURE_FUNCTION
             If (String.Equals(Me._FUNCTION, value) = false) Then
                 Me.SendPropertyChanging
                 Me._FUNCTION = value
-                Me.SendPropertyChanged("[FUNCTION]")
+                Me.SendPropertyChanged("FUNCTION")
             End If
         End Set
     End Property
