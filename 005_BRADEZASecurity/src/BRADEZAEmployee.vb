@@ -275,8 +275,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        rst = sCmd.ExecuteReader
         Try
+            rst = sCmd.ExecuteReader
             ' With no matching row the properties keep their previous values. With several rows
             ' the last one wins.
             While rst.Read()
@@ -346,8 +346,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 sReturnValue = sCmd.ExecuteScalar()
             End If
@@ -393,8 +393,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 curjob = sCmd.ExecuteScalar()
                 sReturnValue = curjob
@@ -429,8 +429,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 ' CLng rounds the weekly hours to a whole number with banker's rounding before
                 ' they are returned as Double. For example, 37.5 gives 38 and 36.5 gives 36. No
@@ -467,8 +467,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 sReturnValue = sCmd.ExecuteScalar().ToString()
 
@@ -506,9 +506,9 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
 
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 sUserId = sCmd.ExecuteScalar()
             End If
@@ -567,9 +567,9 @@ Public Class BRADEZAEmployee
             sCmd.CommandText = SQLQ
             sCmd.Connection = mConnection
             mConnection.Open()
-            rst = sCmd.ExecuteReader
 
             Try
+                rst = sCmd.ExecuteReader
                 While rst.Read()
                     If rst.GetString(0) Is DBNull.Value Then
                         sEmpName = " ,"
@@ -587,7 +587,7 @@ Public Class BRADEZAEmployee
 
             Catch ex As Exception
             Finally
-                rst.Close()
+                If Not rst Is Nothing Then rst.Close()
                 mConnection.Close()
             End Try
 
@@ -623,8 +623,8 @@ Public Class BRADEZAEmployee
             If mConnection.State <> ConnectionState.Open Then
                 mConnection.Open()
             End If
-            sCmd.ExecuteScalar()
             Try
+                sCmd.ExecuteScalar()
                 If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                     sEmailAddress = sCmd.ExecuteScalar()
 
@@ -669,9 +669,9 @@ Public Class BRADEZAEmployee
                 mConnection.Close()
             End If
             mConnection.Open()
-            sCmd.ExecuteScalar()
 
             Try
+                sCmd.ExecuteScalar()
                 If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                     sUserId = sCmd.ExecuteScalar()
                 End If
@@ -718,8 +718,8 @@ Public Class BRADEZAEmployee
         sCmd.Connection = mConnection
         mConnection.Open()
 
-        rst = sCmd.ExecuteReader
         Try
+            rst = sCmd.ExecuteReader
             While rst.Read()
                 If xSerialNo.Equals("S/N - 2351W") Then
                     If Not rst.GetValue(0) Is DBNull.Value Then
@@ -758,7 +758,7 @@ Public Class BRADEZAEmployee
         Catch ex As Exception
 
         Finally
-            rst.Close()
+            If Not rst Is Nothing Then rst.Close()
             mConnection.Close()
 
         End Try
@@ -790,8 +790,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 ' Converting through Double accepts a decimal value, so 1234.0 becomes 1234.
                 iSuperNo = CInt(CDbl(sCmd.ExecuteScalar()))
@@ -849,8 +849,8 @@ Public Class BRADEZAEmployee
         sCmd.CommandText = SQLQ
         sCmd.Connection = mConnection
         mConnection.Open()
-        sCmd.ExecuteScalar()
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 iSuperNo = CInt(CDbl(sCmd.ExecuteScalar()))
             End If
@@ -913,9 +913,9 @@ Public Class BRADEZAEmployee
         sCmd.Parameters.AddWithValue("?", xStartDate)
         sCmd.Parameters.AddWithValue("?", xEndDate)
         mConnection.Open()
-        sCmd.ExecuteScalar()
 
         Try
+            sCmd.ExecuteScalar()
             If sCmd.ExecuteScalar() IsNot DBNull.Value Then
                 sEntryUser = sCmd.ExecuteScalar()
             End If
