@@ -61,13 +61,13 @@ namespace TelsaVio
                     return null;
                 using (var tq = new TemplateRepository())
                 {
-                    var temp = tq.GetTemplateByID(templateid); 
-                    if (temp != null)
+                    var template = tq.GetTemplateByID(templateid); 
+                    if (template != null)
                     {
                         // A null TP_SHOW_WEEKEND counts as false. If the template is not found the
                         // flag keeps its default.
-                        if (temp.TP_SHOW_WEEKEND.HasValue)
-                            info.ShowWeekendTemplateLeve = temp.TP_SHOW_WEEKEND.Value;
+                        if (template.TP_SHOW_WEEKEND.HasValue)
+                            info.ShowWeekendTemplateLeve = template.TP_SHOW_WEEKEND.Value;
                         else
                             info.ShowWeekendTemplateLeve = false; 
                     }
