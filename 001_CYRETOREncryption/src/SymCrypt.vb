@@ -67,11 +67,11 @@ Public Class SymCrypt
                 ' and place them in a string.
                 Dim bytOut(bytIn.Length - 1) As Byte
                 Dim bytesRead As Integer = 0
-                Dim n As Integer = csDecrypt.Read(bytOut, 0, bytOut.Length)
-                Do While n > 0
-                    bytesRead += n
+                Dim n As Integer
+                Do
                     n = csDecrypt.Read(bytOut, bytesRead, bytOut.Length - bytesRead)
-                Loop
+                    bytesRead += n
+                Loop While n > 0
 
                 ' Return the decrypted string
                 Return System.Text.Encoding.Unicode.GetString(bytOut, 0, bytesRead)
