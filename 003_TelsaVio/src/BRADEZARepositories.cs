@@ -106,12 +106,13 @@ namespace TelsaVio
             try
             {
                 // Attach throws when this context already tracks the entity or tracking is off.
-                // The exception is ignored so SubmitChanges still runs.
+                // For an entity it tracks, the exception is ignored so SubmitChanges still runs.
                 _ctx.HR_SECURE_ATTENDANCEs.Attach(e);
                 _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception)
             {
+                if (_ctx.HR_SECURE_ATTENDANCEs.GetOriginalEntityState(e) == null) throw;
             }
             _ctx.SubmitChanges();
 
@@ -316,12 +317,13 @@ namespace TelsaVio
             try
             {
                 // Attach throws when this context already tracks the entity or tracking is off.
-                // The exception is ignored so SubmitChanges still runs.
+                // For an entity it tracks, the exception is ignored so SubmitChanges still runs.
                 _ctx.HR_CALREQTRACKINGs.Attach(e);
                 _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
             catch (Exception)
             {
+                if (_ctx.HR_CALREQTRACKINGs.GetOriginalEntityState(e) == null) throw;
             }
             _ctx.SubmitChanges();
 

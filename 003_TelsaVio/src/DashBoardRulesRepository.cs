@@ -295,7 +295,7 @@ namespace TelsaVio
                 this._ctx.HR_DASHBOARD_RULEs.Attach(dr);
                 this._ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, dr);
             }
-            catch (Exception ex) { }
+            catch (Exception ex) { if (this._ctx.HR_DASHBOARD_RULEs.GetOriginalEntityState(dr) == null) throw; }
             _ctx.SubmitChanges();
 
             return (1);

@@ -81,7 +81,7 @@ namespace TelsaVio
             try {
                 _ctx.HR_DASHBOARD_ITEMs.Attach(m);
                 _ctx.Refresh(RefreshMode.KeepCurrentValues, m);
-            } catch (Exception) {}
+            } catch (Exception) { if (_ctx.HR_DASHBOARD_ITEMs.GetOriginalEntityState(m) == null) throw; }
             _ctx.SubmitChanges();
             return 1;
         }

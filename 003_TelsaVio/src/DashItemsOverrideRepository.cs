@@ -86,7 +86,7 @@ namespace TelsaVio
 				_ctx.HR_DASHITEM_OVERRIDEs.Attach(m);
 				_ctx.Refresh(RefreshMode.KeepCurrentValues, m);
 			}
-			catch (Exception) { }
+			catch (Exception) { if (_ctx.HR_DASHITEM_OVERRIDEs.GetOriginalEntityState(m) == null) throw; }
 			
 			_ctx.SubmitChanges();
 			return 1;

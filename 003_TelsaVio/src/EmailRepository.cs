@@ -297,7 +297,7 @@ namespace TelsaVio
                 _ctx.HR_EMAILs.Attach(e);
                 _ctx.Refresh(RefreshMode.KeepCurrentValues, e);
             }
-            catch (Exception ex) { }
+            catch (Exception ex) { if (_ctx.HR_EMAILs.GetOriginalEntityState(e) == null) throw; }
             _ctx.SubmitChanges();
             return 1;
         }

@@ -260,6 +260,7 @@ namespace TelsaVio
             }
             catch (Exception)
             {
+                if (_ctx.HREMPs.GetOriginalEntityState(emp) == null) throw;
             }
             _ctx.SubmitChanges();
             return 1;

@@ -150,6 +150,7 @@ namespace TelsaVio
             }
             catch (Exception ex)
             {
+                if (_ctx.HR_FOLLOW_UPs.GetOriginalEntityState(fup) == null) throw;
             }
 
             _ctx.SubmitChanges();

@@ -104,6 +104,7 @@ namespace TelsaVio
             }
             catch (Exception)
             { 
+                if (_ctx.HR_HOLIDAYs.GetOriginalEntityState(h) == null) throw;
             }
             if (Commit)
                 _ctx.SubmitChanges();

@@ -180,6 +180,7 @@ namespace TelsaVio
             }
             catch (Exception)
             {
+                if (_ctx.HRENTHRs.GetOriginalEntityState(ent) == null) throw;
             }
             _ctx.SubmitChanges();
 

@@ -98,13 +98,13 @@ namespace TelsaVio
             try
             {
                 // Attach registers the detached record so SubmitChanges can write it. An Attach
-                // exception is ignored and the submit still runs.
+                // exception for a record this context tracks is ignored and the submit still runs.
                 _ctx.HR_JOB_HISTORies.Attach(j);
                 _ctx.Refresh(RefreshMode.KeepCurrentValues, j);
             }
             catch (Exception ex)
             {
-
+                if (_ctx.HR_JOB_HISTORies.GetOriginalEntityState(j) == null) throw;
             }
             _ctx.SubmitChanges();
             return 1;

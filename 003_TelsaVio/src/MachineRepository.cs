@@ -92,7 +92,7 @@ namespace TelsaVio
                 this._ctx.HR_MACHINE_NUMs.Attach(h);
                 this._ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, h);
             }
-            catch (Exception ex) { }
+            catch (Exception ex) { if (this._ctx.HR_MACHINE_NUMs.GetOriginalEntityState(h) == null) throw; }
 
             if (Commit == true)
             {

@@ -130,8 +130,8 @@ namespace TelsaVio
             return 1;
         }
         /// <summary>
-        /// An error while attaching is ignored. With Commit set, the context's pending changes are
-        /// still submitted.
+        /// An error while attaching a row this context tracks is ignored. With Commit set, the
+        /// context's pending changes are still submitted.
         /// </summary>
         public int UpdateMachine(HRTABL r)
         {
@@ -142,6 +142,7 @@ namespace TelsaVio
             }
             catch (Exception)
             {
+                if (_ctx.HRTABLs.GetOriginalEntityState(r) == null) throw;
             }
             if (Commit)
                 _ctx.SubmitChanges();

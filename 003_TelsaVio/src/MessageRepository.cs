@@ -92,8 +92,8 @@ namespace TelsaVio
             return 1;
         }
         /// <summary>
-        /// An error while attaching is ignored, and every pending change on the context is still
-        /// submitted.
+        /// An error while attaching a message this context tracks is ignored, and every pending
+        /// change on the context is still submitted.
         /// </summary>
         public int UpdateMessage(HR_MESSAGE m)
         {
@@ -104,6 +104,7 @@ namespace TelsaVio
             }
             catch (Exception)
             {
+                if (_ctx.HR_MESSAGEs.GetOriginalEntityState(m) == null) throw;
             }
             _ctx.SubmitChanges();
             return 1;

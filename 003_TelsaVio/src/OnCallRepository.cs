@@ -186,13 +186,14 @@ namespace TelsaVio
         {
             try
             {
-                // Attach failures are ignored, as in the other repositories, so changes this
-                // context already tracks still go out on submit.
+                // Attach failures for an entity this context tracks are ignored, as in the other
+                // repositories, so its changes still go out on submit.
                 _ctx.HR_ONCALL_HOURs.Attach(h);
                 _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, h);
             }
             catch (System.Exception)
             {
+                if (_ctx.HR_ONCALL_HOURs.GetOriginalEntityState(h) == null) throw;
             }
 
             if (this.Commit)

@@ -110,6 +110,7 @@ namespace TelsaVio
             }
             catch (Exception ex)
             {
+                if (_ctx.HRPARCOs.GetOriginalEntityState(e) == null) throw;
             }
             _ctx.SubmitChanges();
             return (1);

@@ -102,8 +102,8 @@ namespace TelsaVio
 
         public int UpdatePhoto(HR_PHOTO p) 
         {
-            // A failed Attach is ignored, for example when an entity with the same key is already
-            // tracked by this context, so SubmitChanges still runs.
+            // A failed Attach is ignored when this context tracks the photo, so SubmitChanges
+            // still runs. Any other failure, such as another photo with the same key, is thrown.
             try
             {
                 _ctx.HR_PHOTOs.Attach(p);
@@ -111,7 +111,7 @@ namespace TelsaVio
             }
             catch (Exception)
             { 
-                    
+                if (_ctx.HR_PHOTOs.GetOriginalEntityState(p) == null) throw;
             }
             
             _ctx.SubmitChanges();

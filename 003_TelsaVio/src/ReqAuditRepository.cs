@@ -108,7 +108,7 @@ namespace TelsaVio
                 _ctx.HR_REQAUDITs.Attach(a);
                 _ctx.Refresh(RefreshMode.KeepCurrentValues, a);
             }
-            catch ( Exception ex ) { }
+            catch (Exception ex) { if (_ctx.HR_REQAUDITs.GetOriginalEntityState(a) == null) throw; }
             _ctx.SubmitChanges();
             return 1;
         }

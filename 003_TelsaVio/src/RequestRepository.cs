@@ -1779,7 +1779,7 @@ namespace TelsaVio
                 _ctx.HR_VACTIMEOFF_REQs.Attach(att);
                 _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, att);
             }
-            catch (Exception E) { }
+            catch (Exception E) { if (_ctx.HR_VACTIMEOFF_REQs.GetOriginalEntityState(att) == null) throw; }
 
             _ctx.SubmitChanges();
 

@@ -136,9 +136,10 @@ namespace TelsaVio
 
         public int UpdateScheduleDetail(HR_SCHEDULER_DETAIL h)
         {
-            // An attach failure is swallowed, and with Commit false nothing is written here.
+            // An attach failure for a detail this context tracks is swallowed, and with Commit
+            // false nothing is written here.
             try { _ctx.HR_SCHEDULER_DETAILs.Attach(h); _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, h); }
-            catch (Exception) { }
+            catch (Exception) { if (_ctx.HR_SCHEDULER_DETAILs.GetOriginalEntityState(h) == null) throw; }
 
             if (Commit) { _ctx.SubmitChanges(); }
 

@@ -458,8 +458,8 @@ namespace TelsaVio
         }
 
         /// <summary>
-        /// An exception from Attach, for example when the entity is already tracked by this
-        /// context, is ignored. The submit still runs when Commit is set.
+        /// An exception from Attach for an entity already tracked by this context is ignored.
+        /// The submit still runs when Commit is set.
         /// </summary>
         public int UpdateSchedule(HR_SCHEDULER sch)
         {
@@ -470,6 +470,7 @@ namespace TelsaVio
             }
             catch (Exception)
             {
+                if (_ctx.HR_SCHEDULERs.GetOriginalEntityState(sch) == null) throw;
             }
             if (Commit)
             {

@@ -247,13 +247,14 @@ namespace TelsaVio
         {
             try
             {
-                // Any exception from Attach is ignored, and the changes pending in the context are
-                // still submitted.
+                // An exception from Attach for a rule this context tracks is ignored, and the
+                // changes pending in the context are still submitted.
                 _ctx.HRWORKSCHDRULEs.Attach(wsr);
                 _ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, wsr);
             }
             catch (Exception)
             {
+                if (_ctx.HRWORKSCHDRULEs.GetOriginalEntityState(wsr) == null) throw;
             }
             _ctx.SubmitChanges();
             return 1;

@@ -179,6 +179,7 @@ namespace TelsaVio
             }
             catch (Exception ex)
             {
+                if (_ctx.HR_SETTINGs.GetOriginalEntityState(e) == null) throw;
             }
             _ctx.SubmitChanges();
             return (1);

@@ -103,6 +103,7 @@ namespace TelsaVio
             }
             catch (System.Exception)
             {
+                if (_ctx.HR_TEMPLATEs.GetOriginalEntityState(e) == null) throw;
             }
             _ctx.SubmitChanges();
 

@@ -393,7 +393,7 @@ namespace TelsaVio
         {
 
             try { this._ctx.HR_SECURE_BASICs.Attach(u); this._ctx.Refresh(System.Data.Linq.RefreshMode.KeepCurrentValues, u); }
-            catch (Exception) { }
+            catch (Exception) { if (this._ctx.HR_SECURE_BASICs.GetOriginalEntityState(u) == null) throw; }
             this._ctx.SubmitChanges();
             return 1;
         }

@@ -587,6 +587,7 @@ namespace TelsaVio
             }
             catch (Exception)
             {
+                if (_ctx.HR_VACTIMEOFF_REQ_WRKs.GetOriginalEntityState(u) == null) throw;
             }
 
             if (Commit) _ctx.SubmitChanges();

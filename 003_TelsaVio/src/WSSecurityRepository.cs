@@ -143,6 +143,7 @@ namespace TelsaVio
             }
             catch (Exception ex)
             {
+                if (_ctx.HR_WEBSERVSECURITies.GetOriginalEntityState(e) == null) throw;
             }
             _ctx.SubmitChanges();
             return (1);
