@@ -125,9 +125,9 @@ namespace TelsaVio
             }
         }
 
-        public DateTime Start { get { return new DateTime(Year, Month, Day, Hour, Min, 00); } set { Year = value.Year; Day = value.Day; Month = value.Month; Hour = value.Hour; if (value.Hour == 0) { Hours = 8; Hour = int.Parse(Hours.ToString()); } else { Hour = value.Hour; } Min = value.Minute; } }
+        public DateTime Start { get { return new DateTime(Year, Month, Day, Hour, Min, 00); } set { Year = value.Year; Day = value.Day; Month = value.Month; Hour = value.Hour; if (value.Hour == 0) { Hour = 8; } else { Hour = value.Hour; } Min = value.Minute; } }
 
-        public DateTime End { get { return new DateTime(EYear, EMonth, EDay, EHour, EMin, 00); } set { EYear = value.Year; EDay = value.Day; EMonth = value.Month; if (value.Hour == 0) { Hours += 8; EHour = int.Parse(Hours.ToString()); } else { EHour = value.Hour; } EMin = value.Minute; } }
+        public DateTime End { get { return new DateTime(EYear, EMonth, EDay, EHour, EMin, 00); } set { EYear = value.Year; EDay = value.Day; EMonth = value.Month; if (value.Hour == 0) { EHour = Math.Min((int)(Hours + 8), 23); } else { EHour = value.Hour; } EMin = value.Minute; } }
         public string Title { get; set; }
         public bool AllDay { get; set; }
         public int Duration { get; set; }
@@ -183,12 +183,15 @@ namespace TelsaVio
                                 str += "className : 'custom',\n";
             }
 
-            string rtx = ((evt.Description).Replace(Environment.NewLine, "<br>").Replace("'", @"\'").Replace("\"", @"\""")) ?? "";
+            // Each argument is a string in the script of a javascript: URL, which is itself a string here: both are
+            // escaped, and '%' is kept from the URL's decoding.
+            string rtx = HttpUtility.JavaScriptStringEncode((evt.Description).Replace(Environment.NewLine, "<br>")) ?? "";
+            string title = HttpUtility.JavaScriptStringEncode(evt.Title.Replace(Environment.NewLine, "<br>"));
 
             if (evt.Status == "APPROVED" && evt.EventType == "Request")
-                str += "url: 'javascript:ShowDetails2(\"" + rtx + "\",\"" + evt.Title.Replace(Environment.NewLine, "<br>").Replace("'", @"\'").Replace("\"", @"\""") + "\"," + evt.EventID + ");'\n";
+                str += "url: '" + HttpUtility.JavaScriptStringEncode("javascript:ShowDetails2(\"" + rtx + "\",\"" + title + "\"," + evt.EventID + ");").Replace("%", "%25") + "'\n";
             else
-                str += "url: 'javascript:ShowDetails(\"" + rtx + "\",\"" + evt.Title.Replace(Environment.NewLine, "<br>").Replace("'", @"\'").Replace("\"", @"\""") + "\");'\n";
+                str += "url: '" + HttpUtility.JavaScriptStringEncode("javascript:ShowDetails(\"" + rtx + "\",\"" + title + "\");").Replace("%", "%25") + "'\n";
 
             return "{\n" + str + "},\n"; //remove the comma after the last event
 
@@ -264,8 +267,8 @@ namespace TelsaVio
                     AllDay = @allDay,
                     Duration = x,
                     URL = "",
-                    Description = (req.REASON_DESC + " from " + req.VT_FROM.Value.ToString("d") + " to " + req.VT_TO.Value.ToString("d")) + (req.IsScheduleRequest ? "Total Hour(s): " : " Hour(s) per day: ") + Math.Round(Helpers.GetDouble(req.VT_HRS), 2) + "<br>" + (req.VT_EMPCOMM) + "<br>" + (req.VT_SUPERCOMM),
-                    ToolTip = req.VT_EMPCOMM + "<br>" + req.VT_SUPERCOMM,
+                    Description = (req.REASON_DESC + " from " + req.VT_FROM.Value.ToString("d") + " to " + req.VT_TO.Value.ToString("d")) + (req.IsScheduleRequest ? "Total Hour(s): " : " Hour(s) per day: ") + Math.Round(Helpers.GetDouble(req.VT_HRS), 2) + "<br>" + HttpUtility.HtmlEncode(req.VT_EMPCOMM) + "<br>" + HttpUtility.HtmlEncode(req.VT_SUPERCOMM),
+                    ToolTip = HttpUtility.HtmlEncode(req.VT_EMPCOMM) + "<br>" + HttpUtility.HtmlEncode(req.VT_SUPERCOMM),
                     Reason = req.VT_REASON,
                     EmpNbr = req.VT_EMPNBR.Value.ToString(),
                     Status = req.VT_APPROVED,
@@ -332,8 +335,8 @@ namespace TelsaVio
                     AllDay = @allDay,
                     Duration = 1,
                     URL = "",
-                    Description = (req.REASON_DESC + " from " + req.VT_DOR.Value.ToString("d") + " to " + req.VT_DOR.Value.ToString("d")) + " Hour: " + Math.Round(Helpers.GetDouble(req.VT_HRS), 2) + "<br>" + (req.VT_SUPERCOMM),
-                    ToolTip = req.VT_SUPERCOMM,
+                    Description = (req.REASON_DESC + " from " + req.VT_DOR.Value.ToString("d") + " to " + req.VT_DOR.Value.ToString("d")) + " Hour: " + Math.Round(Helpers.GetDouble(req.VT_HRS), 2) + "<br>" + HttpUtility.HtmlEncode(req.VT_SUPERCOMM),
+                    ToolTip = HttpUtility.HtmlEncode(req.VT_SUPERCOMM),
                     Reason = req.VT_REASON,
                     EmpNbr = req.VT_EMPNBR.Value.ToString(),
                     Status = req.VT_APPROVED,
@@ -397,8 +400,8 @@ namespace TelsaVio
                     AllDay = @allDay,
                     Duration = 1,
                     URL = "",
-                    Description = (req.REASON_DESC + " Date: " + req.AD_DOA.Value.ToString("d")) + " Hour: " + Math.Round(Helpers.GetDouble(req.AD_HRS), 2) + "<br>" + (req.AD_COMM),
-                    ToolTip = req.AD_COMM,
+                    Description = (req.REASON_DESC + " Date: " + req.AD_DOA.Value.ToString("d")) + " Hour: " + Math.Round(Helpers.GetDouble(req.AD_HRS), 2) + "<br>" + HttpUtility.HtmlEncode(req.AD_COMM),
+                    ToolTip = HttpUtility.HtmlEncode(req.AD_COMM),
                     Reason = req.AD_REASON,
                     EmpNbr = req.AD_EMPNBR.Value.ToString(),
                     Status = req.AD_SOURCE == "ESSAP" ? "APPROVED" : "",

@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using System.Text.RegularExpressions;
 using System.Web;
 using BRADEZADataAccess;
 using Xunit;
@@ -56,6 +57,22 @@ namespace TelsaVio.Tests
             }
             using (var ev = new Event(Host.Ctx(), Serial, "req7000", "VT_APPROVED = 'APPROVED' AND VT_FROM BETWEEN " + July, false, false))
                 Assert.Equal(new[] { ids[1] }, ev.AllEvents.Select(x => x.EventID));
+
+            // Part of a day from 9 AM with no end time, and a comment with quotes, a backslash, markup and '%'.
+            var part = New(7061, Monday, Monday, "RQSICK", 3.5m);
+            part.VT_FTIME = "09:00 AM";
+            part.VT_EMPCOMM = "Back at 9 \"sharp\", C:\\temp <b>100%</b>";
+            int id = Submit(part);
+            using (var ev = new Event(Host.Ctx(), Serial, "req7000", "VT_REQID = " + id, false, false))
+            {
+                var e = ev.AllEvents.Single();
+                Assert.Equal(new object[] { Monday.AddHours(9), 3.5, Monday }, new object[] { e.Start, e.Hours, e.End.Date });
+                // What the page's script, then the javascript: URL, hand to ShowDetails to show as HTML.
+                string call = Uri.UnescapeDataString(Regex.Unescape(Regex.Match(ev.GetAllEventJson(), "url: '(.*)'\n").Groups[1].Value));
+                string html = Regex.Unescape(Regex.Match(call, "^javascript:ShowDetails\\(\"(.*?)\",\"").Groups[1].Value);
+                Assert.DoesNotContain("<b>", html);
+                Assert.EndsWith("<br>" + part.VT_EMPCOMM + "<br>", HttpUtility.HtmlDecode(html));
+            }
         }
 
         [Fact]
