@@ -203,9 +203,9 @@ namespace TelsaVio
             string tmp = "";
             foreach (HR_HOLIDAY h in hldys)
             {
-                // Every entry must have a date. Dates use the current culture's short format, and
-                // each is followed by a comma.
-                tmp += h.HL_DATE.Value.ToString("d") + ",";
+                // An entry with no date is skipped. Dates use the current culture's short format,
+                // and each is followed by a comma.
+                if (h.HL_DATE.HasValue) tmp += h.HL_DATE.Value.ToString("d") + ",";
             }
             return tmp; 
         }
@@ -232,7 +232,7 @@ namespace TelsaVio
             List<HR_HOLIDAY> lst = query.ToList();
             foreach (HR_HOLIDAY h in lst)
             {
-                tmp += h.HL_DATE.Value.ToString("d") + ",";
+                if (h.HL_DATE.HasValue) tmp += h.HL_DATE.Value.ToString("d") + ",";
             }
             return tmp; 
         }

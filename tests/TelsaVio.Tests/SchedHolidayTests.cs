@@ -40,6 +40,16 @@ namespace TelsaVio.Tests
                 Assert.DoesNotContain(Thu.ToString("d"), s);
                 Assert.True(HolidayRepository.IsHoliday(ctx, Emp, Fri));
             }
+            // A holiday with no date is left out of both lists.
+            Host.Sql("INSERT INTO HR_HOLIDAY (HL_NAME, HL_STATE) VALUES ({0}, {1})", "sch none", "SC");
+            try
+            {
+                using (var db = new HolidayRepository(true))
+                    Assert.Contains(Wed.ToString("d") + ",", HolidayRepository.AsString(db.GetEmployeeHolidays(Emp)));
+                using (var ctx = INFOHRDBDataContext.CreateContext())
+                    Assert.Contains(Fri.ToString("d") + ",", new HolidayRepository(ctx).AsString());
+            }
+            finally { Host.Sql("DELETE FROM HR_HOLIDAY WHERE HL_NAME = {0}", "sch none"); }
         }
 
         [Fact]
