@@ -50,8 +50,8 @@ Public Class BRADEZASecurity
             If Len(Value) > 0 Then
                 For i = 1 To Len(Value)
                     ValueEnc = Value
-                    ValueEnc = Asc(Mid(Value, i, 1))
-                    ValueEnc = Chr(ValueEnc + 2)
+                    ValueEnc = AscW(Mid(Value, i, 1))
+                    ValueEnc = ChrW(ValueEnc + 2)
                     ValueEnc = Mid(Value, 1, i - 1) & ValueEnc & Mid(Value, i + 1, Len(Value) - i)
                     Value = ValueEnc
                 Next
@@ -86,8 +86,8 @@ Public Class BRADEZASecurity
             End If
             If Len(Value) > 0 And Len(Value) < 255 Then
                 For i = 1 To Len(Value)
-                    ValueEnc = Asc(Mid(Value, i, 1))
-                    ValueEnc = Chr(ValueEnc - 2)
+                    ValueEnc = AscW(Mid(Value, i, 1))
+                    ValueEnc = ChrW(ValueEnc - 2)
                     ValueEnc = Mid(Value, 1, i - 1) & ValueEnc & Mid(Value, i + 1, Len(Value) - i)
                     Value = ValueEnc
                 Next

@@ -15,6 +15,7 @@ Public Class PasswordScrambleTests
         Dim stored As String = s.EncryptPasswordMultiLang("abc")
         Assert.Equal("/edcf", stored)
         Assert.Equal("abc", s.DecryptPasswordMultiLang(stored))
+        Assert.Equal("Жю€é", s.DecryptPasswordMultiLang(s.EncryptPasswordMultiLang("Жю€é")))
     End Sub
 
 End Class
