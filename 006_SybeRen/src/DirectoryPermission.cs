@@ -44,13 +44,12 @@ namespace SybeRen
                 "\" /C /grant \"" +
                 (Username ?? "").Replace("\"", "") + "\":";
 
-            // Grant rights on both the directory and its subdirectories
-            // default is to modify
-            Parameters += "(OI)(CI)M";
+            // Grant the rights on the directory, and on its subdirectories when they inherit
+            Parameters += (InheritSubDirectories ? "(OI)(CI)" : "") + UserRights;
 
             // (OI)(CI) makes new children inherit the grant. /T also applies it to existing
             // subfolders and files, and /C keeps going past errors.
-            Parameters += " /T";
+            if (InheritSubDirectories) Parameters += " /T";
 
             Process p = new Process();
             p.StartInfo.FileName = "icacls.exe";

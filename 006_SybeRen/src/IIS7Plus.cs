@@ -235,8 +235,9 @@ namespace SybeRen
                     }
                 }
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                throw new Exception(ex.Message, ex);
             }
         }
 

@@ -80,6 +80,11 @@ namespace SybeRen.Tests
             IIS7Plus.RemoveIISWebsite("Nowhere");
             Assert.False(IIS7Plus.IsWebsiteExists("Hr"));
             Assert.True(IIS7Plus.IsWebsiteExists("Blank"));
+
+            // IIS's configuration can't be written: the site is not made, and the call says so.
+            File.WriteAllText(Path.Combine(Dir, "locked"), "");
+            Environment.SetEnvironmentVariable("IIS_APPLICATIONHOST_CONFIG", Path.Combine(Dir, "locked", "applicationHost.config"));
+            Assert.Throws<Exception>(() => IIS7Plus.CreateSite(Dir, "new.local", "New", "HrPool"));
         }
 
         [Fact]

@@ -19,6 +19,14 @@ namespace SybeRen.Tests
             Assert.Equal(0, Mode(folder + "/bin/a.dll") & 0x12); // no group or other write yet
             Assert.True(new DirectoryPermission(folder, "IIS_IUSRS", "M").SetAce());
             Assert.Equal(0x12, Mode(folder + "/bin/a.dll") & 0x12);
+
+            // The default rights read only; without inheritance only the folder itself gets them.
+            string other = Path.Combine(Dir, "other");
+            Directory.CreateDirectory(Path.Combine(other, "bin"));
+            Assert.True(new DirectoryPermission(other, "IIS_IUSRS", "R").SetAce());
+            Assert.Equal(0, Mode(other) & 0x12);
+            Assert.True(new DirectoryPermission(other, "IIS_IUSRS", "M") { InheritSubDirectories = false }.SetAce());
+            Assert.Equal(new[] { 0x12, 0 }, new[] { Mode(other) & 0x12, Mode(other + "/bin") & 0x12 });
         }
 
         [Fact]
