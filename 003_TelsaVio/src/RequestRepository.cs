@@ -1097,7 +1097,7 @@ namespace TelsaVio
         {
             if (cache)
             {
-                List<HR_VACTIMEOFF_REQ> Rs = (List<HR_VACTIMEOFF_REQ>)Helpers.GetFromUserCache("LargeTBL");
+                List<HR_VACTIMEOFF_REQ> Rs = (List<HR_VACTIMEOFF_REQ>)Helpers.GetFromUserCache("LargeList");
                 if(Rs!=null) return Rs;
             }
             var R = from r in GetSupervisorRequests(Serial, LoginEmpnbr, UserID, SupervisorEmail, approved, all, deleted, allrejapp, "", viewOwn, loginUser)
@@ -1105,7 +1105,7 @@ namespace TelsaVio
             var results = R.ToList();
 
             if (cache)
-                Helpers.AddTOUserCacheFor20Min("LargeTBL", results, 20);
+                Helpers.AddTOUserCacheFor20Min("LargeList", results, 20);
 
             return results;      
         } 
@@ -1226,14 +1226,16 @@ namespace TelsaVio
                 Query += " order by ED_SURNAME, vt_from desc";
             if (AppDel)
             {
-                List<HR_VACTIMEOFF_REQ> htsession = (List<HR_VACTIMEOFF_REQ>)HttpContext.Current.Session[UserID + "APPROVEDDELETED"];
+                // Kept per query and its values, so each set of filters has its own list.
+                string key = UserID + "APPROVEDDELETED" + Query + string.Join("|", args);
+                List<HR_VACTIMEOFF_REQ> htsession = (List<HR_VACTIMEOFF_REQ>)HttpContext.Current.Session[key];
                 if (htsession == null)
                 {
                     var T = _ctx.ExecuteQuery<HR_VACTIMEOFF_REQ>(Query, args.ToArray());
                     if (T == null)
                         return null;
                     htsession = T.ToList();
-                    HttpContext.Current.Session[UserID + "APPROVEDDELETED"] = htsession;
+                    HttpContext.Current.Session[key] = htsession;
                 }
                 return htsession;
             }

@@ -45,6 +45,10 @@ namespace TelsaVio.Tests
                 var all = Ids(repo.GetSupervisorRequests(false, true, false, false, 0, 1000, "VT_FROM", true, "7030"));
                 Assert.Contains(ids[0], all);
                 Assert.DoesNotContain(ids[2], all);
+                Assert.Contains(ids[0], Ids(repo.GetSupervisorRequests(false, false, false, true, 0, 1000, "VT_FROM", true, "7030")));
+                Assert.Equal(new[] { ids[2], ids[3] }, Ids(repo.GetSupervisorRequests(true, false, false, true, 0, 1000, "VT_FROM", true, "7030")).Intersect(ids).OrderBy(i => i));
+                Assert.Equal(2, repo.GetSupervisorRequestsTable(false, false, false, false, true, true, "7030").Rows.Count);
+                Assert.Equal(new[] { ids[0], ids[1] }, Ids(repo.GetSupervisorRequests(false, false, false, false, true, true, "7030")).OrderBy(i => i));
             }
         }
 
