@@ -1602,7 +1602,7 @@ namespace TelsaVio
 
             var T = (from r in GetAllActive()
                      where r.VT_REQID == id
-                     && employees.Contains(r.VT_EMPNBR.Value.ToString())
+                     && employees.Split(',').Contains(r.VT_EMPNBR.Value.ToString())
                      select r);
 
             if (T == null)
@@ -1894,7 +1894,7 @@ namespace TelsaVio
                 r.VT_ISWRKLOGGED = true;
                 if (c > 0)
                 {
-                    if (empnbr == 0) empnbr = r.VT_EMPNBR.Value;
+                    if (all) empnbr = r.VT_EMPNBR.Value;
                     rs += WorkTable.CopyRequest(c, empnbr, true);
                     WorkTable.SubmitChanges();
                 }

@@ -40,7 +40,7 @@ namespace TelsaVio
         {
             get
             {
-                if (_hr == null)
+                if (_hr == null || _hr.EmpNbr != EmpNbr)
                     _hr = new HolidayRepository(Serial, EmpNbr, LoginEmpnbr, UserID, true);
                 return _hr;
             }

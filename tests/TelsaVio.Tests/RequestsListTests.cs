@@ -32,6 +32,11 @@ namespace TelsaVio.Tests
                 Assert.Empty(repo.GetTimeRequests(true));
                 Assert.Equal(Fri, repo.GetRequestById(t1).VT_FROM);
                 Assert.Null(repo.GetRequestById(-1));
+                // User req7040 sees only employee 7040, not 704.
+                Employee(704);
+                int other = Submit(New(704, Wed, Wed));
+                Assert.Equal(v1, repo.GetActiveRequestById("req7040", v1).RefeNo);
+                Assert.Null(repo.GetActiveRequestById("req7040", other));
             }
         }
 
@@ -171,6 +176,15 @@ namespace TelsaVio.Tests
             }
             Assert.Equal("07-02=8 07-03=8", Days(id));
             Assert.True(Get(id).VT_ISWRKLOGGED);
+
+            // Tuesday is a holiday of province RQ only: each employee's days follow his own province.
+            Employee(7052, with: e => e.ED_PROV = "RX");
+            int[] both = { Submit(New(7051, Monday, Holiday)), Submit(New(7052, Monday, Holiday)) };
+            Host.Sql("DELETE FROM HR_VACTIMEOFF_REQ_WRK WHERE VT_REQID IN ({0}, {1})", both[0], both[1]);
+            Host.Sql("UPDATE HR_VACTIMEOFF_REQ SET VT_ISWRKLOGGED = 1 WHERE VT_REQID NOT IN ({0}, {1})", both[0], both[1]);
+            using (var repo = Repo(7051))
+                repo.ResetWorkTable();
+            Assert.Equal(new[] { "06-30=8", "06-30=8 07-01=8" }, both.Select(Days));
         }
     }
 }
