@@ -215,7 +215,6 @@ namespace TelsaVio
         /// </summary>
         public string AsString()
         {
-            string tmp = "";
             EmployeeRepository empr = new EmployeeRepository(int.Parse(EmpNbr), true);
             string sql = "SELECT * FROM HR_HOLIDAY WHERE 1=1 ";
             string prov = empr.Employee.ED_PROV;
@@ -229,12 +228,7 @@ namespace TelsaVio
             {
                 return null;
             }
-            List<HR_HOLIDAY> lst = query.ToList();
-            foreach (HR_HOLIDAY h in lst)
-            {
-                if (h.HL_DATE.HasValue) tmp += h.HL_DATE.Value.ToString("d") + ",";
-            }
-            return tmp; 
+            return AsString(query.ToList());
         }
 
         public static List<HR_HOLIDAY> GetEmpHolidays(int empnbr)
