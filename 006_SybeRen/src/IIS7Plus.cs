@@ -18,11 +18,11 @@ namespace SybeRen
 
 
         /// <summary>
-        /// Matches applications whose path ends with poolname, case-insensitively, and reconfigures
-        /// the pool each one runs in rather than a pool named poolname. With a poolname of "hr",
-        /// both "/hr" and "/myhr" match. When no application matches, a pool named poolname is
-        /// created instead, using CreateAppPool's own settings, so the version argument is not
-        /// applied on that path.
+        /// Matches applications whose path ends with "/" plus poolname, case-insensitively, and
+        /// reconfigures the pool each one runs in rather than a pool named poolname. With a poolname
+        /// of "hr", "/hr" matches and "/myhr" does not. When no application matches, a pool named
+        /// poolname is created instead, using CreateAppPool's own settings, so the version argument
+        /// is not applied on that path.
         /// </summary>
         public static void ChangeAppPoolRuntime(string poolname, string version)
         {
@@ -37,7 +37,7 @@ namespace SybeRen
                 {
                     // Every matching application across all sites is changed, so two sites with
                     // the same application path both have their pools reset.
-                    if (application.Path.ToUpper().EndsWith(poolname.ToUpper()))
+                    if (application.Path.ToUpper().EndsWith("/" + poolname.ToUpper()))
                     {
                         // Each setting indexes the pools collection by name, so all four edits land
                         // on the same pools object for this application.
@@ -63,9 +63,8 @@ namespace SybeRen
         }
 
         /// <summary>
-        /// Returns the first site with any binding whose text contains the port digits anywhere. A
-        /// port of 80 also matches a binding on 8080 or an address containing "80", so the result
-        /// depends on site order. Returns an empty string when nothing matches.
+        /// Returns the first site with any binding on the port, the field before the host header in
+        /// the binding text. Returns an empty string when nothing matches.
         /// </summary>
         public static string GetSiteNameByHostNamePort(int port)
         {
@@ -75,7 +74,7 @@ namespace SybeRen
                 {
                     foreach (Binding binding in site.Bindings)
                     {
-                        if (binding.ToString().ToLower().IndexOf(port.ToString()) > -1)
+                        if (Enumerable.Reverse(binding.BindingInformation.Split(':')).ElementAtOrDefault(1) == port.ToString())
                         {
                             return site.Name.ToString();
                         }
@@ -167,8 +166,8 @@ namespace SybeRen
         }
 
         /// <summary>
-        /// Same loose port match as GetSiteNameByHostNamePort, so a port can match as part of a
-        /// longer number; returns the Id of the first site found, or an empty string.
+        /// Same port match as GetSiteNameByHostNamePort; returns the Id of the first site found, or
+        /// an empty string.
         /// </summary>
         public static string GetSiteIdByHostNamePort(int port)
         {
@@ -178,7 +177,7 @@ namespace SybeRen
                 {
                     foreach (Binding binding in site.Bindings)
                     {
-                        if (binding.ToString().ToLower().IndexOf(port.ToString()) > -1)
+                        if (Enumerable.Reverse(binding.BindingInformation.Split(':')).ElementAtOrDefault(1) == port.ToString())
                         {
                             return site.Id.ToString();
                         }

@@ -47,12 +47,16 @@ namespace SybeRen.Tests
             IIS7Plus.CreateAppPool("hr", true);
             IIS7Plus.AddVirtualDirectory("Default Web Site", "hr", "/docs", Dir, "", "");
             IIS7Plus.AssignSiteToPool(Dir, "Default Web Site", "hr");
+            IIS7Plus.CreateAppPool("myhr", true);
+            IIS7Plus.AddVirtualDirectory("Default Web Site", "myhr", "/docs", Dir, "", "");
+            IIS7Plus.AssignSiteToPool(Dir, "Default Web Site", "myhr");
             IIS7Plus.ChangeAppPoolRuntime("HR", "v2.0");
             IIS7Plus.ChangeAppPoolRuntime("Other", "v2.0");
             ServerManager iis = new ServerManager();
             Assert.Equal("v2.0", iis.ApplicationPools["hr"].ManagedRuntimeVersion);
             Assert.Equal(ManagedPipelineMode.Classic, iis.ApplicationPools["hr"].ManagedPipelineMode);
             Assert.Equal("v4.0", iis.ApplicationPools["DefaultAppPool"].ManagedRuntimeVersion);
+            Assert.Equal("v4.0", iis.ApplicationPools["myhr"].ManagedRuntimeVersion);
             Assert.Equal("v4.0", iis.ApplicationPools["Other"].ManagedRuntimeVersion);
         }
     }
@@ -161,8 +165,8 @@ namespace SybeRen.Tests
         {
             Assert.Equal("", IIS7Plus.GetSiteNameByHostName("nowhere.local"));
             Assert.Equal("", IIS7Plus.GetSiteIdByHostName("nowhere.local"));
-            Assert.Equal("", IIS7Plus.GetSiteNameByHostNamePort(21));
-            Assert.Equal("", IIS7Plus.GetSiteIdByHostNamePort(21));
+            Assert.Equal("", IIS7Plus.GetSiteNameByHostNamePort(808));
+            Assert.Equal("", IIS7Plus.GetSiteIdByHostNamePort(808));
             Assert.Null(IIS7Plus.FindSiteIDAndNameByHostHeader(""));
             Assert.Null(IIS7Plus.FindSiteIDAndNameByHostHeader("nowhere.local"));
         }
