@@ -916,7 +916,7 @@ namespace TelsaVio
                     select req;
             }
 
-            List<HR_VACTIMEOFF_REQ> R = null;
+            List<HR_VACTIMEOFF_REQ> R = new List<HR_VACTIMEOFF_REQ>();
             if (v && t)
                 R = L.ToList();
             else if (v)
@@ -1502,11 +1502,13 @@ namespace TelsaVio
                 if (Helpers.IsNumeric(empnbr))
                     sWhr = sWhr + " AND VT_EMPNBR = " + empnbr;
                 if (Helpers.IsDate(f))
+                {
                     sWhr = sWhr + "AND ('" + Helpers.UniversalDate(f) + "' BETWEEN VT_FROM AND VT_TO";
-                if (Helpers.IsDate(t))
-                    sWhr = sWhr + " OR '" + Helpers.UniversalDate(t) + "' BETWEEN VT_FROM AND VT_TO ";
+                    if (Helpers.IsDate(t))
+                        sWhr = sWhr + " OR '" + Helpers.UniversalDate(t) + "' BETWEEN VT_FROM AND VT_TO ";
 
-                sWhr = sWhr + " and VT_FROM  between '" + Helpers.UniversalDate(f) + "'and '" + Helpers.UniversalDate(t) + "' or VT_TO between '" + Helpers.UniversalDate(f) + "' and '" + Helpers.UniversalDate(t) + "')";
+                    sWhr = sWhr + " and VT_FROM  between '" + Helpers.UniversalDate(f) + "'and '" + Helpers.UniversalDate(t) + "' or VT_TO between '" + Helpers.UniversalDate(f) + "' and '" + Helpers.UniversalDate(t) + "')";
+                }
 
                 if (Helpers.GetString(refno) != "")
                 {
@@ -1764,7 +1766,11 @@ namespace TelsaVio
                 CopyValues(att, req);
                 SubmitChanges();
             }
-            catch (Exception E) { }
+            catch (Exception E)
+            {
+                log.Error(E.Message + " - " + E.Source + " - " + E.StackTrace);
+                throw;
+            }
 
             WorkTable.CopyRequest(id);
             WorkTable.SubmitChanges();
@@ -2776,7 +2782,7 @@ namespace TelsaVio
             if (cancellatioinRequestStartDate.Date == orginalRequestEndDate.Date) 
                 return true;
 
-            if (cancellatioinRequestStartDate.Date == orginalRequestEndDate.Date)
+            if (cancellatioinRequestEndDate.Date == orginalRequestEndDate.Date)
                 return true;
             return false;
         }

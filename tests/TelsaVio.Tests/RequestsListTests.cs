@@ -64,6 +64,11 @@ namespace TelsaVio.Tests
                 Assert.Equal(2, repo.GetEmployeeRequestsByStatusCount(7041, true, "SUBMITTED", false, "req7043", 7043, Mail(7043)));
                 Assert.Equal(1, repo.GetEmployeeRequestsByStatusCount(7041, true, "SUBMITTED", true, "req7043", 7043, Mail(7043)));
             }
+            // A user with neither read right gets no requests.
+            Host.SignIn("req7043", 7043);
+            User("req7043", 7043, false);
+            using (var repo = Repo(7043, 7041))
+                Assert.Empty(repo.GetEmployeeRequestsByStatus(7041, true, "SUBMITTED", false, false, "req7043", 7043, Mail(7043)));
         }
 
         [Fact]
@@ -104,6 +109,9 @@ namespace TelsaVio.Tests
             Assert.Equal(new[] { a }, search(null, null, "req7044", false, true, false));
             Assert.Equal(new[] { c }, search(null, null, "req7044", false, false, true));
             Assert.Equal(new[] { late }, search(late.ToString(), null, "req7044", false, true, true));
+            // Without dates the search is not limited to a span.
+            f = t = "";
+            Assert.Equal(new[] { a, c, late }, search(null, null, "req7044", false, true, true).OrderBy(i => i));
         }
 
         [Fact]

@@ -108,6 +108,9 @@ namespace TelsaVio.Tests
             using (var repo = Repo(7016)) Assert.Equal(id, repo.UpdateRequestByCopy(copy));
             Assert.Equal(Fri, Get(id).VT_TO);
             Assert.Equal("07-02=7 07-03=7 07-04=7", Days(id));
+            // A copy of a request that is not stored is not reported as saved.
+            copy.VT_REQID = -1;
+            using (var repo = Repo(7016)) Assert.ThrowsAny<Exception>(() => repo.UpdateRequestByCopy(copy));
         }
 
         [Fact]
@@ -139,6 +142,9 @@ namespace TelsaVio.Tests
             Assert.Equal("07-02=8A 07-03=8A", Days(id));
             Approve(cid, 7000);
             Assert.Equal("", Days(id) + Days(cid));
+            // Cancelling the last days is at the request's end; days in its middle are not.
+            Assert.True(RequestRepository.IsCancellationDatesIntheBeginingOrEnd(Wed, Fri, Thu, Fri));
+            Assert.False(RequestRepository.IsCancellationDatesIntheBeginingOrEnd(Wed, Fri, Thu, Thu));
         }
 
         [Fact]
