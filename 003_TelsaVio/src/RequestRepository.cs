@@ -1591,6 +1591,8 @@ namespace TelsaVio
                         T = E.ToList();
 
                     }
+                    else
+                        T = new List<HR_VACTIMEOFF_REQ>();
 
                 }
 

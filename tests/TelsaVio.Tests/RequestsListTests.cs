@@ -108,6 +108,7 @@ namespace TelsaVio.Tests
             Assert.Equal(new[] { a }, search(null, null, "req7044", true, true, true));
             Assert.Equal(new[] { a }, search(null, null, "req7044", false, true, false));
             Assert.Equal(new[] { c }, search(null, null, "req7044", false, false, true));
+            Assert.Empty(search(null, null, "req7044", false, false, false));
             Assert.Equal(new[] { late }, search(late.ToString(), null, "req7044", false, true, true));
             // Without dates the search is not limited to a span.
             f = t = "";
